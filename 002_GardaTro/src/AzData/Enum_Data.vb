@@ -1,0 +1,3 @@
+Namespace AzData
+
+End Namespace

@@ -1,0 +1,24 @@
+Namespace AzEnum
+''' <summary>
+''' 系统类型
+''' </summary>
+Public Enum WaterSystem As Byte
+    采暖蒸汽 = 14
+    采暖回水 = 15
+    采暖供水 = 16
+    采暖热水回水 = 17
+    采暖热水供水 = 18
+    热力一次回水管 = 19
+    热力一次供水管 = 20
+    燃气管 = 21
+    消防 = 22
+    喷淋 = 23
+    给水 = 24
+    废水 = 25
+    污水 = 26
+    循环 = 27
+    雨水 = 28
+    泵房 = 29
+    冷凝水 = 30
+End Enum
+End Namespace

@@ -1,0 +1,9 @@
+Imports System.Data.SqlServerCe
+
+Public Class CompactDatabaseClass
+
+    Public Sub ComPactData()
+
+    End Sub
+
+End Class
