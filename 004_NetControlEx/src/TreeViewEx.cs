@@ -41,21 +41,28 @@ namespace NetControlEx
             }
         }
 
+        protected override void WndProc(ref Message m)
+        {
+            const int WM_LBUTTONDBLCLK = 0x0203;
+            isDoubleClicking = m.Msg == WM_LBUTTONDBLCLK && !IsRaiseDoubleClick;
+            try
+            {
+                base.WndProc(ref m);
+            }
+            finally
+            {
+                isDoubleClicking = false;
+            }
+        }
+
         protected override void OnMouseDown(MouseEventArgs e)
         {
-            isDoubleClicking = e.Clicks > 1 && !IsRaiseDoubleClick;
             if (e.Button == MouseButtons.Right && IsSelectNodeOnRightClick)
             {
                 TreeNode node = GetNodeAt(e.Location);
                 if (node != null) SelectedNode = node;
             }
             base.OnMouseDown(e);
-        }
-
-        protected override void OnMouseUp(MouseEventArgs e)
-        {
-            base.OnMouseUp(e);
-            isDoubleClicking = false;
         }
 
         protected override void OnBeforeExpand(TreeViewCancelEventArgs e)
