@@ -100,7 +100,7 @@ Namespace AzData
                 nodeXml.RemoveAll()
 
                 Dim xmlDoc As Xml.XmlDocument = nodeXml.OwnerDocument, nodeTmp As Xml.XmlElement
-                For Each data In Rows
+                For Each data As TwoValueData In Rows
                     ' Rows with Value2 of zero are not written, so they are lost on the next read.
                     If data.Value2 <= 0 Then Continue For
 

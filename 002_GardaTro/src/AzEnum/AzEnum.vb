@@ -5,11 +5,11 @@ Namespace AzEnum
         ''' <summary>动力配电</summary>
         动力
         ''' <summary>照明</summary>
-        照明
+        照明插座
         ''' <summary>消防电力</summary>
         消防
         ''' <summary>防雷接地</summary>
-        防雷
+        防雷接地
         ''' <summary>应急照明</summary>
         应急
         ''' <summary>视频监视</summary>
@@ -31,7 +31,7 @@ Namespace AzEnum
     End Enum
 
     ''' <summary>指定电气所用布线类型。</summary>
-    Public Enum WiringType
+    Public Enum CableType
         ''' <summary>电力电缆</summary>
         电力
         ''' <summary>控制电缆</summary>

@@ -45,7 +45,7 @@ Public Class PipeHangerDataC
     ''' Hidden from the property grid. It is changed only through DataType.
     ''' </summary>
     <System.ComponentModel.DisplayName("保温")> _
-    <ComponentModel.Browsable(False)> _
+    <System.ComponentModel.Browsable(False)> _
     Friend ReadOnly Property Insulation As String
         Get
             Return Me._insulation
@@ -55,7 +55,7 @@ Public Class PipeHangerDataC
     ''' <summary>
     ''' Hidden from the property grid. It is changed only through DataType.
     ''' </summary>
-    <ComponentModel.Browsable(False)> _
+    <System.ComponentModel.Browsable(False)> _
     <System.ComponentModel.DisplayName("管道类型")> _
     Friend ReadOnly Property PipeType As String
         Get
