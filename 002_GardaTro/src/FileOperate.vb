@@ -137,7 +137,7 @@ Public Class FileOperate
                 End If
                 Dim targetPart As PackagePart = pkg.CreatePart(filePart, "", CompressionOption.Maximum)
                 Using srcStream As New FileStream(fileName, FileMode.Open, FileAccess.Read)
-                    srcStream.CopyTo(targetPart.GetStream)
+                    srcStream.CopyTo(targetPart.GetStream(FileMode.Create))
                 End Using
             End Using
             Return True

@@ -118,7 +118,7 @@ Partial Public Class BillQuotaDataManager
     End Sub
 
     Public Sub LoadBillList(ByRef tvwList As TreeView)
-        If String.IsNullOrEmpty(QuotaTag) Then Return
+        If String.IsNullOrEmpty(BillTag) Then Return
         Dim sTabName As String = GetProvinceAbbreviation(Me.BillProvince.ToString) & CStr(BillYear)
 
         tvwList.BeginUpdate()

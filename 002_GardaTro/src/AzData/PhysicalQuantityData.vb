@@ -468,6 +468,7 @@ Namespace AzData
                 Me._isComponentData = False
             Else
                 Me._propertyId = CInt(nodeData.GetAttribute("PropertyId"))
+                [Enum].TryParse(Me._physicalQuantityItem.KindProjData.GetPropertyById(Me._propertyId, "构件类型"), Me._componentType)
                 Me._name = nodeData.GetAttribute("Name")
                 Me._formula = nodeData.GetAttribute("Formula")
                 Me._subtotal = CDbl(nodeData.GetAttribute("Subtotal"))

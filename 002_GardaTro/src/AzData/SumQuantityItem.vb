@@ -377,11 +377,11 @@ Namespace AzData
         ''' </summary>
         ''' <param name="lisHangerSumData">所有物量合并的管道集合</param>
         Private Sub CalcConduitHanger(ByVal lisHangerSumData As List(Of SumQuantityData))
-            If (KindProjData.SingleProjData.CalcParamManager.PipeHanger Is Nothing) Then Return
+            If (KindProjData.SingleProjData.CalcParamManager.ConduitHanger Is Nothing) Then Return
             Dim forCalcInfo As String = Nothing '计算过程信息
             Dim sumQty As Double = Nothing '总工程量
 
-            Select Case KindProjData.SingleProjData.CalcParamManager.PipeHanger.FormatType
+            Select Case KindProjData.SingleProjData.CalcParamManager.ConduitHanger.FormatType
                 Case "B" '按系统类型和公称直径计算
                     Dim partModel As CalcParameter.ConduitHangerModelB = KindProjData.SingleProjData.CalcParamManager.ConduitHanger
                     Dim partFactor As Double '系数

@@ -56,8 +56,8 @@ Partial Public Class ConduitInsulateThicknessModelA
                 For Each xmlThickness In xmlSystem.ChildNodes
                     Dim itemObj As New ConduitInsulateThicknessDataA
 
-                    itemObj.StartSize = xmlThickness.GetAttribute("StartSize")
                     itemObj.EndSize = xmlThickness.GetAttribute("EndSize")
+                    itemObj.StartSize = xmlThickness.GetAttribute("StartSize")
                     itemObj.Thickness = xmlThickness.GetAttribute("Value")
 
                     dataObj.InsulateThicknessItem.Add(itemObj)
