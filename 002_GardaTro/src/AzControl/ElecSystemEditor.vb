@@ -107,9 +107,12 @@ Public Class ElecSystemEditor
         ' set before the control loaded.
         Me.btnExtractHorizSystem.Visible = ShowRecoSystemButton
         Me.btnExtractVertSystem.Visible = ShowRecoSystemButton
-        For Each item As String In [Enum].GetNames(GetType(GardaTro.AzEnum.ElectricalSpeciality))
-            tvwPowerBoxList.Nodes.Add(item)
-        Next
+        ' A DataDB set before the control loaded has added the speciality nodes already.
+        If tvwPowerBoxList.Nodes.Count = 0 Then
+            For Each item As String In [Enum].GetNames(GetType(GardaTro.AzEnum.ElectricalSpeciality))
+                tvwPowerBoxList.Nodes.Add(item)
+            Next
+        End If
         ' This sets the default circuit template that new circuits are created from.
         Me.prgDefaultCircuit.SelectedObject = New GardaTro.Electrical.ElectricCircuitData(-1, -1001, "W")
     End Sub
