@@ -55,6 +55,15 @@ namespace NetControlEx
             }
         }
 
+        /// <summary>
+        /// With DrawMode set to OwnerDrawText, the tree still draws the node texts itself.
+        /// </summary>
+        protected override void OnDrawNode(DrawTreeNodeEventArgs e)
+        {
+            e.DrawDefault = true;
+            base.OnDrawNode(e);
+        }
+
         protected override void OnMouseDown(MouseEventArgs e)
         {
             if (e.Button == MouseButtons.Right && IsSelectNodeOnRightClick)

@@ -327,6 +327,7 @@ Namespace DevExpress.XtraEditors
     Public Class PopupContainerEdit
         Inherits ButtonEdit
         Private popup As ToolStripDropDown
+        Private closedAt As Date
         Public Sub New()
             MyBase.New(New RepositoryItemPopupContainerEdit())
             DropDownArrow = True
@@ -336,12 +337,21 @@ Namespace DevExpress.XtraEditors
                 Return DirectCast(MyBase.Properties, RepositoryItemPopupContainerEdit)
             End Get
         End Property
+        ''' <summary>The button opens the drop-down, or closes it when it is open (the press on the button
+        ''' may have closed it already, as a click outside it).</summary>
         Friend Overrides Sub OnButtonClick()
             If Properties.PopupControl Is Nothing Then Return
+            If popup IsNot Nothing AndAlso (popup.Visible OrElse (Date.Now - closedAt).TotalMilliseconds < 300) Then
+                ClosePopup()
+                Return
+            End If
             If popup Is Nothing Then
                 popup = New ToolStripDropDown With {.Padding = Padding.Empty, .AutoSize = False}
                 popup.Items.Add(New ToolStripControlHost(Properties.PopupControl) With {.Margin = Padding.Empty, .Padding = Padding.Empty, .AutoSize = False})
-                AddHandler popup.Closed, Sub() OnPopupClosed(PopupCloseMode.Normal)
+                AddHandler popup.Closed, Sub()
+                                             closedAt = Date.Now
+                                             OnPopupClosed(PopupCloseMode.Normal)
+                                         End Sub
             End If
             popup.Items(0).Size = Properties.PopupControl.Size
             popup.Size = Properties.PopupControl.Size

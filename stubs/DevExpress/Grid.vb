@@ -465,17 +465,15 @@ Namespace DevExpress.XtraGrid
 
     ''' <summary>Shows, focuses, selects and edits the rows of DataSource through MainView.</summary>
     Public Class GridControl
-        Inherits Control
-        Implements ISupportInitialize
+        Inherits CellGridControl
         Private _dataSource As Object
         Private _mainView As BaseView
         Friend Rows As IList = New Object() {}
         Friend ReadOnly Painter As GridPainter
 
         Public Sub New()
-            SetStyle(ControlStyles.UserPaint Or ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or
-                ControlStyles.Selectable Or ControlStyles.ResizeRedraw, True)
             Painter = New GridPainter(Me)
+            Cells = Painter
         End Sub
 
         ''' <summary>Returns the very object assigned; Nothing shows no rows.</summary>
@@ -525,40 +523,5 @@ Namespace DevExpress.XtraGrid
             If Rows Is Nothing Then Rows = New Object() {}
         End Sub
 
-        Protected Overrides Sub OnPaint(e As PaintEventArgs)
-            Painter.Paint(e.Graphics)
-        End Sub
-        Protected Overrides Sub OnResize(e As EventArgs)
-            MyBase.OnResize(e)
-            Painter.Changed()
-        End Sub
-        Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
-            MyBase.OnMouseDown(e)
-            Painter.MouseDown(e)
-        End Sub
-        Protected Overrides Sub OnMouseWheel(e As MouseEventArgs)
-            MyBase.OnMouseWheel(e)
-            Painter.TopRow -= e.Delta \ 40
-        End Sub
-        Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
-            MyBase.OnKeyDown(e)
-            Painter.KeyDown(e)
-        End Sub
-        Protected Overrides Function IsInputKey(keyData As Keys) As Boolean
-            Return keyData = Keys.Up OrElse keyData = Keys.Down OrElse keyData = Keys.Left OrElse keyData = Keys.Right OrElse MyBase.IsInputKey(keyData)
-        End Function
-        Protected Overrides Sub OnGotFocus(e As EventArgs)
-            MyBase.OnGotFocus(e)
-            Invalidate()
-        End Sub
-        Protected Overrides Sub OnLostFocus(e As EventArgs)
-            MyBase.OnLostFocus(e)
-            Invalidate()
-        End Sub
-
-        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-        End Sub
-        Public Sub EndInit() Implements ISupportInitialize.EndInit
-        End Sub
     End Class
 End Namespace

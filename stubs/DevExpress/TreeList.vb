@@ -278,8 +278,7 @@ Namespace DevExpress.XtraTreeList
     ''' ParentID. Focusing a node selects it alone; Ctrl-click and Shift-click select more.
     ''' </summary>
     Public Class TreeList
-        Inherits Control
-        Implements ISupportInitialize
+        Inherits CellGridControl
         Private _dataSource As Object
         Private _focusedNode As TreeListNode
         Friend ReadOnly Painter As TreeListPainter
@@ -287,12 +286,11 @@ Namespace DevExpress.XtraTreeList
         Friend ReadOnly VisibleNodes As New List(Of TreeListNode)
 
         Public Sub New()
-            SetStyle(ControlStyles.UserPaint Or ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or
-                ControlStyles.Selectable Or ControlStyles.ResizeRedraw, True)
             Nodes = New TreeListNodes(Me)
             Selection = New TreeListMultiSelection(Me)
             NodesIterator = New TreeListNodesIterator(Me)
             Painter = New TreeListPainter(Me)
+            Cells = Painter
             Columns = New TreeListColumnCollection(Me)
         End Sub
 
@@ -500,41 +498,6 @@ Namespace DevExpress.XtraTreeList
             Invalidate()
         End Sub
 
-        Protected Overrides Sub OnPaint(e As PaintEventArgs)
-            Painter.Paint(e.Graphics)
-        End Sub
-        Protected Overrides Sub OnResize(e As EventArgs)
-            MyBase.OnResize(e)
-            Painter.Changed()
-        End Sub
-        Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
-            MyBase.OnMouseDown(e)
-            Painter.MouseDown(e)
-        End Sub
-        Protected Overrides Sub OnMouseWheel(e As MouseEventArgs)
-            MyBase.OnMouseWheel(e)
-            Painter.TopRow -= e.Delta \ 40
-        End Sub
-        Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
-            MyBase.OnKeyDown(e)
-            Painter.KeyDown(e)
-        End Sub
-        Protected Overrides Function IsInputKey(keyData As Keys) As Boolean
-            Return keyData = Keys.Up OrElse keyData = Keys.Down OrElse keyData = Keys.Left OrElse keyData = Keys.Right OrElse MyBase.IsInputKey(keyData)
-        End Function
-        Protected Overrides Sub OnGotFocus(e As EventArgs)
-            MyBase.OnGotFocus(e)
-            Invalidate()
-        End Sub
-        Protected Overrides Sub OnLostFocus(e As EventArgs)
-            MyBase.OnLostFocus(e)
-            Invalidate()
-        End Sub
-
-        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-        End Sub
-        Public Sub EndInit() Implements ISupportInitialize.EndInit
-        End Sub
     End Class
 
     ''' <summary>Paints a TreeList: the first column indented by level, with the expand buttons.</summary>

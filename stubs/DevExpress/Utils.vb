@@ -1,7 +1,7 @@
 ' Stand-in for DevExpress (DevExpress.Utils, DevExpress.LookAndFeel), written for GardaTro on
-' System.Windows.Forms: the appearance and format holders its controls set and read, and CellGrid, the
-' painter that GridControl and TreeList share (headers, row indicator, cells, selection, vertical
-' scrolling and in-place editing of the bound rows' properties).
+' System.Windows.Forms: the appearance and format holders its controls set and read, and what
+' GridControl and TreeList share: their base control CellGridControl and CellGrid, the painter (headers,
+' row indicator, cells, selection, vertical scrolling and in-place editing of the bound rows' properties).
 Option Strict On
 Imports System.ComponentModel
 Imports System.Drawing
@@ -92,13 +92,63 @@ Namespace DevExpress.Utils
     End Class
 
     ''' <summary>
+    ''' The control that GridControl and TreeList share: its CellGrid paints it and takes its mouse and keys.
+    ''' </summary>
+    Public MustInherit Class CellGridControl
+        Inherits Control
+        Implements ISupportInitialize
+        Friend Cells As CellGrid
+
+        Friend Sub New()
+            SetStyle(ControlStyles.UserPaint Or ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or
+                ControlStyles.Selectable Or ControlStyles.ResizeRedraw, True)
+        End Sub
+
+        Protected Overrides Sub OnPaint(e As PaintEventArgs)
+            Cells.Paint(e.Graphics)
+        End Sub
+        Protected Overrides Sub OnResize(e As EventArgs)
+            MyBase.OnResize(e)
+            Cells.Changed()
+        End Sub
+        Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+            MyBase.OnMouseDown(e)
+            Cells.MouseDown(e)
+        End Sub
+        Protected Overrides Sub OnMouseWheel(e As MouseEventArgs)
+            MyBase.OnMouseWheel(e)
+            Cells.TopRow -= e.Delta \ 40
+        End Sub
+        Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
+            MyBase.OnKeyDown(e)
+            Cells.KeyDown(e)
+        End Sub
+        Protected Overrides Function IsInputKey(keyData As Keys) As Boolean
+            Return keyData = Keys.Up OrElse keyData = Keys.Down OrElse keyData = Keys.Left OrElse keyData = Keys.Right OrElse MyBase.IsInputKey(keyData)
+        End Function
+        Protected Overrides Sub OnGotFocus(e As EventArgs)
+            MyBase.OnGotFocus(e)
+            Invalidate()
+        End Sub
+        Protected Overrides Sub OnLostFocus(e As EventArgs)
+            MyBase.OnLostFocus(e)
+            Invalidate()
+        End Sub
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
+    End Class
+
+    ''' <summary>
     ''' Paints rows of cells in a control and lets the user focus, select and edit them. The columns share
     ''' the control's width (fixed-width columns keep theirs); rows scroll vertically. The control
     ''' supplies rows, columns, focus and selection and handles clicks.
     ''' </summary>
     Friend MustInherit Class CellGrid
         Protected ReadOnly Host As Control
-        Private ReadOnly scrollBar As New VScrollBar With {.Dock = DockStyle.Right, .Visible = False}
+        Private ReadOnly scrollBar As New VScrollBar With {.Visible = False}
         Private columns As New List(Of CellColumn)
         Private topRowIndex As Integer
         Private focusedColumnIndex As Integer
@@ -173,6 +223,9 @@ Namespace DevExpress.Utils
             syncingScrollBar = True
             scrollBar.Visible = maxTop > 0
             If maxTop > 0 Then
+                ' At the right of the rows, below the column headers.
+                Dim top As Integer = HeaderHeight()
+                scrollBar.SetBounds(Host.ClientSize.Width - scrollBar.Width, top, scrollBar.Width, Math.Max(0, Host.ClientSize.Height - top))
                 Dim page As Integer = Math.Max(1, RowCount - maxTop)
                 scrollBar.Value = 0
                 scrollBar.LargeChange = page
@@ -208,11 +261,14 @@ Namespace DevExpress.Utils
         Private Function BaseRowHeight() As Integer
             Return RowFont.Height + 6
         End Function
+        ''' <summary>Mono draws wrapped text without the padding that MeasureText adds by default, so the
+        ''' text is measured without it, or a cell that fits on one line would get a second one.</summary>
+        Private Const MeasureFlags As TextFormatFlags = TextFormatFlags.WordBreak Or TextFormatFlags.NoPadding
         Private Function HeaderHeight() As Integer
             If Not ShowHeaders Then Return 0
             Dim height As Integer = BaseRowHeight()
             For Each column As CellColumn In columns
-                Dim size As Size = TextRenderer.MeasureText(If(column.Caption, ""), RowFont, New Size(Math.Max(1, column.Width - 6), 0), TextFormatFlags.WordBreak)
+                Dim size As Size = TextRenderer.MeasureText(If(column.Caption, ""), RowFont, New Size(Math.Max(1, column.Width - 6), 0), MeasureFlags)
                 height = Math.Max(height, size.Height + 8)
             Next
             Return height
@@ -223,10 +279,18 @@ Namespace DevExpress.Utils
             Dim rowObject As Object = GetRowObject(row)
             For Each column As CellColumn In columns
                 Dim text As String = CellText(column, GetFieldValue(rowObject, column.FieldName))
-                Dim size As Size = TextRenderer.MeasureText(text, RowFont, New Size(Math.Max(1, column.Width - 6), 0), TextFormatFlags.WordBreak)
+                Dim size As Size = TextRenderer.MeasureText(text, RowFont, New Size(Math.Max(1, column.Width - 6), 0), MeasureFlags)
                 height = Math.Max(height, size.Height + 6)
             Next
             Return height
+        End Function
+        ''' <summary>Where a shown row's cell of the column bound to fieldName is drawn (the rows scrolled as they
+        ''' are); an empty rectangle when no visible column shows that field.</summary>
+        Friend Function CellBounds(row As Integer, fieldName As String) As Rectangle
+            LayoutColumns()
+            Dim column As CellColumn = columns.Find(Function(c) c.FieldName = fieldName)
+            If column Is Nothing Then Return Rectangle.Empty
+            Return New Rectangle(column.Left, HeaderHeight() + RowsHeight(topRowIndex, row - 1), column.Width, RowHeight(row))
         End Function
         Private Function RowsHeight(first As Integer, last As Integer) As Integer
             Dim height As Integer = 0
@@ -441,11 +505,10 @@ Namespace DevExpress.Utils
             editRow = rowObject
             editField = field
             editText = edit.Text
-            Dim y As Integer = HeaderHeight() + RowsHeight(topRowIndex, row - 1)
-            Dim height As Integer = RowHeight(row)
-            If TypeOf item Is RepositoryItemMemoEdit Then height = Math.Max(height, 3 * RowFont.Height + 8)
+            Dim bounds As Rectangle = CellBounds(row, columns(column).FieldName)
+            If TypeOf item Is RepositoryItemMemoEdit Then bounds.Height = Math.Max(bounds.Height, 3 * RowFont.Height + 8)
             edit.Font = RowFont
-            edit.Bounds = New Rectangle(columns(column).Left, y, columns(column).Width, height)
+            edit.Bounds = bounds
             If TypeOf edit Is ButtonEdit AndAlso Not TypeOf edit Is ComboBoxEdit Then
                 ' The ButtonClick handler writes EditValue: it goes to the row at once.
                 AddHandler edit.EditValueChanged, Sub() WriteField(rowObject, field, edit)

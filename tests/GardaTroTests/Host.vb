@@ -20,9 +20,11 @@ Friend NotInheritable Class Host
     Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "GardaTroTests-" & Guid.NewGuid().ToString("N"))
     Public ReadOnly SysDb As New DbClass
     Public ReadOnly Doc As ProjectDocumentManager
-    Private ReadOnly _closer As New ModalCloser()
+    Private ReadOnly _closer As ModalCloser
 
-    Public Sub New()
+    ''' <param name="closeBoxes">False leaves open forms alone, for tests that show controls and answer their boxes.</param>
+    Public Sub New(Optional closeBoxes As Boolean = True)
+        If closeBoxes Then _closer = New ModalCloser()
         Directory.CreateDirectory(Folder)
         Dim dbFile As String = Path.Combine(Folder, "SystemDB.sdf")
         File.Copy(Path.Combine(DataFolder, "SystemDB.sdf"), dbFile)
@@ -143,7 +145,7 @@ Friend NotInheritable Class Host
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        _closer.Dispose()
+        _closer?.Dispose()
         SysDb.Dispose()
         Directory.Delete(Folder, True)
     End Sub

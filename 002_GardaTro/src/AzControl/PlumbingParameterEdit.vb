@@ -139,6 +139,9 @@ Public Class PlumbingParameterEdit
             Dim systemType As AzSystemType = [Enum].Parse(GetType(AzSystemType), Me.tvwConduitInsulateThickness.SelectedNode.Text)
             Dim rowHandle As Integer = DataSource.ConduitInsulateThickness.Add(systemType)
             Me.gvwConduitInsulateThickness.FocusedRowHandle = rowHandle
+            ' A system without rows showed no list: the first Add made one, so bind it (as the
+            ' HVAC editor does), or the new row stays out of sight.
+            If Me.gcConduitInsulateThickness.DataSource Is Nothing Then Me.gcConduitInsulateThickness.DataSource = DataSource.ConduitInsulateThickness.GetSystemData(systemType).InsulateThicknessItem
             Me.gvwConduitInsulateThickness.RefreshData()
         End If
     End Sub

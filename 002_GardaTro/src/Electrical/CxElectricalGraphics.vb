@@ -216,6 +216,10 @@ Namespace Electrical
                     newCircuit = item.Clone(newbox.PowerBoxId, dicMaxCircuitId(newbox.PowerBoxId))
                     newCircuit.DataState = AzEnum.DataState.Added
                     lisCircuitData.Add(newCircuit)
+                    ' Registered like a loaded circuit: without it the copy's names were free, so a
+                    ' circuit added to or renamed in the copied box took a name it already had.
+                    AddHandler newCircuit.CircuitNameChanging, AddressOf Me.ElectricCircuitData_CircuitNameChanging
+                    dicCircuitName(newbox.PowerBoxId).Add(newCircuit.CircuitName)
                 Next
                 selectCircuit.Clear()
 
