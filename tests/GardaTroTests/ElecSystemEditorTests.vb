@@ -76,7 +76,7 @@ Public Class ElecSystemEditorTests
     End Sub
 
     <Fact>
-    Public Sub BoxesAreRenamedCopiedAndDeletedWithTheirCircuits()
+    Public Sub BoxesAreRenamedButNotToAnEmptyNameCopiedAndDeletedWithTheirCircuits()
         Using host As New Host(closeBoxes:=False)
             Dim dbFile As String = Path.Combine(host.Folder, "ProjDB.tmp")
             File.Copy(Path.Combine(Host.DataFolder, "ProjectDB.sdf"), dbFile)
@@ -85,6 +85,10 @@ Public Class ElecSystemEditorTests
                                 Click(boxes.Nodes(0))
                                 Press(editor, "tsrBtnAddPower")
                                 Find(Of SimpleButton)(editor, "btnCreateCircuit").PerformClick()
+                                Press(editor, "tsrBtnRenamePower")
+                                Type(form, vbBack)
+                                Assert.NotNull(Acknowledging("提示", Sub() Enter(form))) ' 配电箱名称不能为空。
+                                Assert.Equal("AL1", boxes.Nodes(0).Nodes(0).Text)
                                 Press(editor, "tsrBtnRenamePower")
                                 Type(form, "AP9")
                                 Enter(form)

@@ -2,7 +2,9 @@ Imports System.IO
 Imports System.Xml
 Imports ClosedXML.Excel
 Imports DevExpress.Spreadsheet
+Imports GardaTro
 Imports GardaTro.AzData
+Imports GardaTro.AzEnum
 Imports Xunit
 
 Public Class ExportTests
@@ -68,6 +70,26 @@ Public Class ExportTests
                 Dim yellow As Integer = Drawing.Color.Yellow.ToArgb()
                 Assert.Equal(yellow, bills.Cell("F2").Style.Fill.BackgroundColor.Color.ToArgb())
                 Assert.NotEqual(yellow, bills.Cell("F3").Style.Fill.BackgroundColor.Color.ToArgb())
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ThePhysicalSheetHoldsTheSecondWireOfAComponentUnderIt()
+        Using host As New Host()
+            Dim kind As KindProjectData = host.AddSingleProject("一号楼").AddKindProject("电气", AzSpecialityCategory.电气工程)
+            kind.AddSystem(New SimpleSystemData(1, 0, "照明", 1))
+            kind.AddQuantity("E1", 1, 1, host.Component(AzComponentType.配线配管, AzCptPropertyName.PipeModel, "SC20", AzCptPropertyName.WiringMode11, "BV-2.5",
+                AzCptPropertyName.WiringCount1, "3", AzCptPropertyName.WiringModel2, "BVR-6", AzCptPropertyName.WiringCount2, "1"), "12", 1)
+            kind.RefreshData(AzReportDataRefreshType.AllData)
+            Dim book As New Workbook()
+            kind.PhysicalQuantityItem.WriteToExcel(book.Worksheets(0))
+            Dim file As String = Path.Combine(host.Folder, "实物量.xlsx")
+            book.SaveDocument(file)
+
+            Using saved As New XLWorkbook(file)
+                Assert.Equal({"照明", "SC20 BV-2.5 36", "BVR-6 12"}, {3, 4, 5}.Select(Function(row) String.Join(" ",
+                    {"A", "B", "C", "K"}.Select(Function(column) saved.Worksheet(1).Cell(column & row).GetString())).Trim()))
             End Using
         End Using
     End Sub

@@ -3,6 +3,7 @@ Imports DevExpress.XtraGrid
 Imports DevExpress.XtraGrid.Views.Grid
 Imports DevExpress.XtraTreeList
 Imports DevExpress.XtraTreeList.Nodes
+Imports GardaTro
 Imports GardaTro.AzControl
 Imports GardaTro.AzData
 Imports GardaTro.AzEnum
@@ -113,5 +114,31 @@ Public Class PhysicalQuantityReportTests
                 Assert.NotNull(wrapped)
                 Assert.Equal("SC20", tree.FocusedNode.GetValue("Name"))
             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ALeafOfAComponentThatTheSumsSplitFocusesItsRow()
+        Run(Sub(kind, report, tree, form)
+                Dim list As TreeView = Find(Of TreeView)(report, "tvwReportCptList")
+                Press(report, "tsrBtnLoadCptListByName")
+                Click(tree, Cell(tree, Node(tree, "动力"), "Name"))
+                Click(list.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text.StartsWith("SC20(暗配)")).Nodes(0))
+                Assert.Equal("SC20", tree.FocusedNode.GetValue("Name"))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheComponentListNamesAParentSystemNodeAfterThatSystem()
+        Using host As New Host()
+            Dim kind As KindProjectData = host.AddElectrical(host.AddSingleProject("一号楼"))
+            kind.AddSystem(New SimpleSystemData(3, 1, "WL1", 3))
+            kind.AddQuantity("E5", 1, 3, host.Component(AzComponentType.配管, AzCptPropertyName.ComponentName, "SC32(明配)"), "6", 1)
+            kind.RefreshData(AzReportDataRefreshType.AllData)
+            Using list As New TreeView()
+                kind.PhysicalQuantityItem.LoadComponentNameList(list)
+                Dim pipe As TreeNode = list.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text.StartsWith("SC32(明配)"))
+                Assert.Equal("SC32(明配)|工程量:6\照明|工程量:6\WL1|工程量:6", pipe.Nodes(0).Nodes(0).FullPath)
+            End Using
+        End Using
     End Sub
 End Class

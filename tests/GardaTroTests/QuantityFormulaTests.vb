@@ -1,4 +1,6 @@
+Imports GardaTro
 Imports GardaTro.AzData
+Imports GardaTro.AzEnum
 Imports Xunit
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
@@ -38,5 +40,17 @@ Public Class QuantityFormulaTests
         End Using
         Assert.Equal("(1.2+3.4)*2【长】+2.5*2", row.Formula)
         Assert.Equal(14.2, row.Subtotal, 9)
+    End Sub
+
+    <Fact>
+    Public Sub AComponentGivenAnEmptyOrUnreadableFormulaLeavesItsKindProjectRefreshable()
+        Using host As New Host()
+            Dim kind As KindProjectData = host.AddElectrical(host.AddSingleProject("一号楼"))
+            For Each formula As String In {"", "3+*2"}
+                Dim pipe As SingleCptQuantity = kind.AddQuantity("E5", 1, 1, host.Component(AzComponentType.配管, AzCptPropertyName.ComponentName, "SC32(明配)"), formula, 1)
+                Assert.Equal("", pipe.Formula)
+                kind.RefreshData(AzReportDataRefreshType.AllData)
+            Next
+        End Using
     End Sub
 End Class

@@ -242,7 +242,7 @@ Public Class ElecSystemEditor
     Private Sub tvwPowerBoxList_AfterLabelEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.NodeLabelEditEventArgs) Handles tvwPowerBoxList.AfterLabelEdit
         Me.tvwPowerBoxList.LabelEdit = False
         ' A Nothing label means the edit ended without a change.
-        If e.Label = Nothing Then
+        If e.Label Is Nothing Then
             Return
         End If
         ' The edit is always cancelled so the tree never shows the raw text. The node text changes

@@ -521,7 +521,7 @@ Public Class PhysicalQuantityReport
             Next
         Else
             ' In component mode only leaf nodes act. A leaf's name is the system id and its root's
-            ' name is the property id.
+            ' name is the sum row's property id, which for a split component is a sub-property id.
             If e.Node.Nodes.Count > 0 Then
                 Return
             End If
@@ -531,8 +531,8 @@ Public Class PhysicalQuantityReport
             End While
             Dim systemId As Integer = CInt(e.Node.Name)
             Dim propertyId As Integer = CInt(pubNode.Name)
-            For Each subDt As PhysicalQuantityData In Me.DataSource.Items
-                If subDt.IsComponentData AndAlso subDt.PropertyId = propertyId AndAlso subDt.SystemId = systemId Then
+            For Each subDt As PhysicalQuantityData In Me.DataSource.KindProjData.SumQuantityItem.Item.Where(Function(sumData) sumData.PropertyId = propertyId).SelectMany(Function(sumData) sumData.PhysicalItem)
+                If subDt.SystemId = systemId Then
                     Dim trlNode As TreeListNode = Me.tlPhyiscalQuantity.FindNodeByFieldValue("ID", subDt.ID)
                     If trlNode Is Nothing Then Exit For
                     Me.tlPhyiscalQuantity.Selection.Clear()

@@ -115,7 +115,7 @@ Public Class PhysicalQuantityItem
                     nodex.Nodes.Add(obj.Key.Id.ToString, obj.Key.Name & "|工程量:" & currentSysValue)
                 Else
                     If dicNodes.ContainsKey(obj.Key.ParentId) = False Then
-                        dicNodes.Add(obj.Key.ParentId, nodex.Nodes.Add(obj.Key.ParentId.ToString, obj.Key.Name))
+                        dicNodes.Add(obj.Key.ParentId, nodex.Nodes.Add(obj.Key.ParentId.ToString, _kindProjData.GetSystemById(obj.Key.ParentId).Name))
                         dicSystemCount.Add(obj.Key.ParentId, 0)
                     End If
                     dicNodes(obj.Key.ParentId).Nodes.Add(obj.Key.Id.ToString, obj.Key.Name & "|工程量:" & currentSysValue)
@@ -293,8 +293,8 @@ Public Class PhysicalQuantityItem
                 startRow += 1
                 startSubRow = startRow
                 ' Every system written here must own at least one component row, or this lookup
-                ' throws.
-                For Each componentId As Integer In dicComponentId(systemId)
+                ' throws. A component's own child row (its second wiring set) follows it.
+                For Each componentId As Integer In dicComponentId(systemId).SelectMany(Function(id) If(dicComponentId.ContainsKey(id), {id}.Concat(dicComponentId(id)), {id}))
                     elecPhysicalData = CType(dicPhysicalData(componentId), ElectricPhysicalQuantityData)
                     workSheet.Cells(startRow, 1).Value = elecPhysicalData.Name
                     workSheet.Cells(startRow, 2).Value = elecPhysicalData.WiringModel

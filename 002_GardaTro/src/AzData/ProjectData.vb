@@ -126,7 +126,7 @@ Namespace AzData
     Public Class SingleCptQuantity
         Private _graphicId As String
         Private _floorNum As SByte
-        Private _formula As String
+        Private _formula As String = ""
         Private _quantity As Double
         Private _multiple As Byte = 1
         Private _systemId As Integer
