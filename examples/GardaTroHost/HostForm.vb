@@ -20,7 +20,10 @@ Public Class HostForm
     Private ReadOnly _pages As New TabControl With {.Dock = DockStyle.Fill}
     Private ReadOnly _rtf As New NetControlEx.RtfEditor With {.Dock = DockStyle.Fill}
     Private ReadOnly _kindViews As New Dictionary(Of KindProjectData, Control())
-    Private ReadOnly _elecEditors As New List(Of ElecSystemEditor)
+    Private _shownKindProj As KindProjectData
+    ' The one electrical system editor live, of the shown electrical kind project: it loads every box and
+    ' circuit when it gets its database, so it is saved and let go when that kind project is left or saved.
+    Private _elecEditor As ElecSystemEditor
 
     Public Sub New(ByVal packagePath As String)
         _packagePath = packagePath
@@ -34,7 +37,6 @@ Public Class HostForm
         Directory.CreateDirectory(_projFolder)
         If _packagePath Is Nothing Then NewProject() Else OpenProject()
         _projDb.DbLogin(ProjFile("ProjDB.tmp"), "")
-        _rtf.OpenRtfFile(ProjFile("ProjDescription.rtf"))
         BuildWindow()
     End Sub
 
@@ -81,6 +83,8 @@ Public Class HostForm
         Next
         _pages.TabPages.Add("编制说明")
         _pages.TabPages(PageNames.Length).Controls.Add(_rtf)
+        ' Mono's RichTextBox keeps a file's formatting only when it loads the file once it is shown.
+        AddHandler _rtf.Load, Sub() _rtf.OpenRtfFile(ProjFile("ProjDescription.rtf"))
         Controls.AddRange({_pages, _projectTree, tools})
 
         Dim root As TreeNode = _projectTree.Nodes.Add(_doc.ProjProperty.Name)
@@ -91,21 +95,43 @@ Public Class HostForm
             Next
         Next
         _projectTree.ExpandAll()
-        AddHandler _projectTree.AfterSelect, AddressOf ShowKindProject
+        AddHandler _projectTree.AfterSelect, Sub(s, e) If TypeOf e.Node.Tag Is KindProjectData Then ShowKindProject(DirectCast(e.Node.Tag, KindProjectData))
         If root.Nodes.Count > 0 AndAlso root.Nodes(0).Nodes.Count > 0 Then _projectTree.SelectedNode = root.Nodes(0).Nodes(0)
     End Sub
 
-    Private Sub ShowKindProject(ByVal sender As Object, ByVal e As TreeViewEventArgs)
-        Dim kindProj As KindProjectData = TryCast(e.Node.Tag, KindProjectData)
-        If kindProj Is Nothing Then Return
+    Private Sub ShowKindProject(ByVal kindProj As KindProjectData)
+        SaveElecSystem()
+        _shownKindProj = kindProj
         If Not _kindViews.ContainsKey(kindProj) Then _kindViews.Add(kindProj, CreateViews(kindProj))
+        If kindProj.SpecialityCategory = AzSpecialityCategory.电气工程 Then _elecEditor = CreateElecSystemEditor(kindProj)
         For i As Integer = 0 To PageNames.Length - 1
             _pages.TabPages(i).Controls.Clear()
-            _pages.TabPages(i).Controls.Add(_kindViews(kindProj)(i))
+            Dim view As Control = If(i = 3, _elecEditor, _kindViews(kindProj)(i))
+            If view IsNot Nothing Then _pages.TabPages(i).Controls.Add(view)
         Next
     End Sub
 
-    ''' <summary>The kind project's controls, in the order of PageNames.</summary>
+    ''' <summary>Saves the live electrical system editor, if any, and lets it go; True when there is none.</summary>
+    Private Function SaveElecSystem() As Boolean
+        If _elecEditor Is Nothing Then Return True
+        Dim saved As Boolean = _elecEditor.Save()
+        _elecEditor.Dispose()
+        _elecEditor = Nothing
+        Return saved
+    End Function
+
+    ''' <summary>A new 电气系统定义 editor of the kind project, loaded from the project database.</summary>
+    Private Function CreateElecSystemEditor(ByVal kindProj As KindProjectData) As ElecSystemEditor
+        Dim elecSystem As New ElecSystemEditor With {.KindProjId = kindProj.ID, .ShowRecoSystemButton = True, .Dock = DockStyle.Fill}
+        elecSystem.DataDB = _projDb
+        AddHandler elecSystem.ExtractHorzSystemClick,
+            Sub(s, e) TipDialog.Show(Me, "从图纸中识别电气系统(A型)", "在图纸中选取配电箱及其水平回路，提取为" & kindProj.Name & "的系统", TipDialog.TipMessageButtons.OK, TipDialog.TipMessageIcon.Information)
+        AddHandler elecSystem.ExtractVertSystemClick,
+            Sub(s, e) TipDialog.Show(Me, "从图纸中识别电气系统(B型)", "在图纸中选取系统图的竖向干线，提取为" & kindProj.Name & "的系统", TipDialog.TipMessageButtons.OK, TipDialog.TipMessageIcon.Information)
+        Return elecSystem
+    End Function
+
+    ''' <summary>The kind project's controls, in the order of PageNames, but for the electrical system editor.</summary>
     Private Function CreateViews(ByVal kindProj As KindProjectData) As Control()
         Dim calcParam As CalculateParamData = kindProj.SingleProjData.CalcParamManager
         Dim physical As New PhysicalQuantityReport With {.AllowEdit = True}
@@ -113,9 +139,6 @@ Public Class HostForm
         Dim sum As New SumQuantityReport With {.DataSource = kindProj.SumQuantityItem}
         Dim billQuota As New BillQuotaQuantityReport With {.SysBillQuotaManager = _doc.SystemBillQuotaManager}
         billQuota.DataSource = kindProj.BillQuotaQuantityItem
-        Dim elecSystem As New ElecSystemEditor With {.KindProjId = kindProj.ID, .ShowRecoSystemButton = True}
-        elecSystem.DataDB = _projDb
-        _elecEditors.Add(elecSystem)
 
         ' The kind project's systems as the popup takes them: one row a sub-system, under its system.
         Dim systems As New DataTable
@@ -134,14 +157,10 @@ Public Class HostForm
         AddHandler physical.GraphicCheckNodeDoubleClick,
             Sub(s, e) TipDialog.Show(Me, "在图纸中选中这些图元", String.Join("、", e.GraphicIds), TipDialog.TipMessageButtons.OK, TipDialog.TipMessageIcon.Information)
         AddHandler physical.SummedSelectedNodeData, Sub(s, e) sum.RefreshDataSource()
-        AddHandler elecSystem.ExtractHorzSystemClick,
-            Sub(s, e) TipDialog.Show(Me, "从图纸中识别电气系统(A型)", "在图纸中选取配电箱及其水平回路，提取为" & kindProj.Name & "的系统", TipDialog.TipMessageButtons.OK, TipDialog.TipMessageIcon.Information)
-        AddHandler elecSystem.ExtractVertSystemClick,
-            Sub(s, e) TipDialog.Show(Me, "从图纸中识别电气系统(B型)", "在图纸中选取系统图的竖向干线，提取为" & kindProj.Name & "的系统", TipDialog.TipMessageButtons.OK, TipDialog.TipMessageIcon.Information)
 
-        Dim views() As Control = {physical, sum, billQuota, elecSystem, New ElecParameterEdit With {.DataSource = calcParam},
+        Dim views() As Control = {physical, sum, billQuota, Nothing, New ElecParameterEdit With {.DataSource = calcParam},
             New HvacParameterEdit With {.DataSource = calcParam}, New PlumbingParameterEdit With {.DataSource = calcParam}, pickPanel}
-        For Each view As Control In views
+        For Each view As Control In views.Where(Function(v) v IsNot Nothing)
             view.Dock = DockStyle.Fill
         Next
         Return views
@@ -155,14 +174,15 @@ Public Class HostForm
                 _packagePath = dialog.FileName
             End Using
         End If
-        For Each editor As ElecSystemEditor In _elecEditors
-            editor.Save()
-        Next
-        _rtf.SaveRtfFile(ProjFile("ProjDescription.rtf"))
+        ' The editor is saved, and a new one loaded from the database shows the saved boxes and circuits.
+        Dim saved As Boolean = SaveElecSystem()
+        If _shownKindProj IsNot Nothing Then ShowKindProject(_shownKindProj)
+        ' An editor never shown has not loaded the description, which then stays as it is.
+        If _rtf.Created Then _rtf.SaveRtfFile(ProjFile("ProjDescription.rtf"))
         _doc.ExportToXml().Save(ProjFile("ProjConfig.xml"))
         ' The project database is closed while it is packed.
         _projDb.Dispose()
-        Dim saved As Boolean = FileOperate.CompressFolder(_projFolder, _packagePath, True)
+        saved = FileOperate.CompressFolder(_projFolder, _packagePath, True) AndAlso saved
         _projDb.DbLogin(ProjFile("ProjDB.tmp"), "")
         TipDialog.Show(Me, If(saved, "工程已保存", "工程保存失败"), _packagePath, TipDialog.TipMessageButtons.OK,
                        If(saved, TipDialog.TipMessageIcon.Information, TipDialog.TipMessageIcon.Error))
