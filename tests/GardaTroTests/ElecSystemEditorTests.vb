@@ -114,4 +114,27 @@ Public Class ElecSystemEditorTests
             Assert.Equal({"W1 1 True", "W1 2 True", "W2 2 True"}, Table(dbFile, "Select CircuitCode,Pid,IsDelete From Az_Elec_Circuit Order By ID"))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub ABoxDeletedBeforeItWasSavedLeavesTheNextBoxItsCircuits()
+        Using host As New Host(closeBoxes:=False)
+            Dim dbFile As String = Path.Combine(host.Folder, "ProjDB.tmp")
+            File.Copy(Path.Combine(Host.DataFolder, "ProjectDB.sdf"), dbFile)
+            Edit(dbFile, 3, Sub(editor, form)
+                                Dim boxes As TreeView = Find(Of TreeView)(editor, "tvwPowerBoxList")
+                                Click(boxes.Nodes(0))
+                                Press(editor, "tsrBtnAddPower")
+                                Press(editor, "tsrBtnDeletePower")
+                                Click(boxes.Nodes(0))
+                                Press(editor, "tsrBtnAddPower")
+                                Find(Of SimpleButton)(editor, "btnCreateCircuit").PerformClick()
+                                Assert.True(editor.Save())
+                            End Sub)
+            Edit(dbFile, 3, Sub(editor, form)
+                                Dim boxes As TreeView = Find(Of TreeView)(editor, "tvwPowerBoxList")
+                                Assert.Equal({"AL1"}, boxes.Nodes(0).Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+                                Assert.Equal({"W1 照明"}, Circuits(editor))
+                            End Sub)
+        End Using
+    End Sub
 End Class

@@ -272,34 +272,35 @@ Public Class ElecSystemEditor
             ' Boxes are written before circuits. Unchanged items are skipped, and the loop stops
             ' at the first failed statement.
             For Each item As GardaTro.Electrical.ElectricPowerBoxData In Me.dtElecCircuit.ItemPowerBoxs
-                Select Case item.DataState
-                    Case AzEnum.DataState.Unchanged
-                        Continue For
-                    Case AzEnum.DataState.Deleted
-                        Me.DataDB.SqlParameters.Add(item.PowerBoxId)
-                        bolResult = Me.DataDB.ExecSQLPara(strDeleteSQL, False, "更新配电箱数据失败。")
-                        If bolResult Then
-                            ' Deleting a box also flags every circuit whose Pid is that box, so no
-                            ' live circuit points to a deleted box.
-                            bolResult = Me.DataDB.ExecSQLPara("Update Az_Elec_Circuit Set IsDelete=1 Where Pid=" & item.PowerBoxId, False, "更新配电箱数据失败。")
-                        End If
-                    Case Else
-                        ' The box update ends with ID and the insert ends with KindProjId, so
-                        ' these five shared values must stay first and in this order.
-                        Me.DataDB.SqlParameters.Add(item.PowerBoxName)
-                        Me.DataDB.SqlParameters.Add(item.Width)
-                        Me.DataDB.SqlParameters.Add(item.Height)
-                        Me.DataDB.SqlParameters.Add(item.Thickness)
-                        Me.DataDB.SqlParameters.Add(item.SpecialityType.ToString)
+                If item.DataState = AzEnum.DataState.Unchanged Then Continue For
+                ' A box deleted before it was ever saved is still inserted, so the database numbers
+                ' the boxes after it as the table did.
+                If item.DataState <> AzEnum.DataState.Deleted OrElse item.IsUnsaved Then
+                    ' The box update ends with ID and the insert ends with KindProjId, so
+                    ' these five shared values must stay first and in this order.
+                    Me.DataDB.SqlParameters.Add(item.PowerBoxName)
+                    Me.DataDB.SqlParameters.Add(item.Width)
+                    Me.DataDB.SqlParameters.Add(item.Height)
+                    Me.DataDB.SqlParameters.Add(item.Thickness)
+                    Me.DataDB.SqlParameters.Add(item.SpecialityType.ToString)
 
-                        If item.DataState = AzEnum.DataState.Modified Then
-                            Me.DataDB.SqlParameters.Add(item.PowerBoxId)
-                            bolResult = Me.DataDB.ExecSQLPara(strUpdateSQL, False, "更新配电箱数据失败。")
-                        Else
-                            Me.DataDB.SqlParameters.Add(item.KindProjId)
-                            bolResult = Me.DataDB.ExecSQLPara(strInsertSQL, False, "新增配电箱数据失败。")
-                        End If
-                End Select
+                    If item.DataState = AzEnum.DataState.Modified Then
+                        Me.DataDB.SqlParameters.Add(item.PowerBoxId)
+                        bolResult = Me.DataDB.ExecSQLPara(strUpdateSQL, False, "更新配电箱数据失败。")
+                    Else
+                        Me.DataDB.SqlParameters.Add(item.KindProjId)
+                        bolResult = Me.DataDB.ExecSQLPara(strInsertSQL, False, "新增配电箱数据失败。")
+                    End If
+                End If
+                If bolResult AndAlso item.DataState = AzEnum.DataState.Deleted Then
+                    Me.DataDB.SqlParameters.Add(item.PowerBoxId)
+                    bolResult = Me.DataDB.ExecSQLPara(strDeleteSQL, False, "更新配电箱数据失败。")
+                    If bolResult Then
+                        ' Deleting a box also flags every circuit whose Pid is that box, so no
+                        ' live circuit points to a deleted box.
+                        bolResult = Me.DataDB.ExecSQLPara("Update Az_Elec_Circuit Set IsDelete=1 Where Pid=" & item.PowerBoxId, False, "更新配电箱数据失败。")
+                    End If
+                End If
 
                 If Not bolResult Then
                     Exit For

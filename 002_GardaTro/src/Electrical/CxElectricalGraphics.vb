@@ -234,6 +234,7 @@ Namespace Electrical
         Public Function DeletePowerBoxItem(ByVal powerBoxId As Integer) As Boolean
             For Each item As ElectricPowerBoxData In lisPowerBoxData
                 If item.PowerBoxId = powerBoxId Then
+                    item.IsUnsaved = (item.DataState = AzEnum.DataState.Added)
                     item.DataState = AzEnum.DataState.Deleted
                     dicPowerName(item.SpecialityType.ToString).Remove(item.PowerBoxName)
                     Return True
@@ -478,6 +479,11 @@ Namespace Electrical
                 _DataState = value
             End Set
         End Property
+
+        ''' <summary>
+        ''' True for a box deleted before it was ever saved. Save still inserts it, then flags it.
+        ''' </summary>
+        Friend Property IsUnsaved As Boolean
 
         Friend Sub New(ByVal powerBoxId As Integer, ByVal kindProjId As Byte)
             _powerBoxId = powerBoxId
