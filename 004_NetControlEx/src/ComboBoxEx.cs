@@ -14,6 +14,8 @@ namespace NetControlEx
         public ComboBoxEx()
         {
             tipItem.SetToolTip(this, this.Text);
+            this.MouseEnter += new EventHandler(ComboboxEx_MouseEnter);
+            tipItem.Popup += new PopupEventHandler(tipItem_Popup);
         }
         protected override void OnDropDown(EventArgs e)
         {
