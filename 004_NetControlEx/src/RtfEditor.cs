@@ -220,7 +220,15 @@ namespace NetControlEx
             this.sfdRtf.FileName = "编制说明";
             if ((this.sfdRtf.ShowDialog(this) == DialogResult.OK))
             {
-                rtxProjectDescription.SaveFile(sfdRtf.FileName);
+                try
+                {
+                    rtxProjectDescription.SaveFile(sfdRtf.FileName);
+                }
+                catch (Exception err)
+                {
+                    MessageBox.Show(this, "导出RTF文档错误，错误信息：\r" + err.Message, "提示", MessageBoxButtons.OK, MessageBoxIcon.Information);
+                    return;
+                }
                 if ((MessageBox.Show(this, "编制说明导出完成，位置信息如下：\r" + this.sfdRtf.FileName + "，是否打开?", "导出", MessageBoxButtons.YesNo, MessageBoxIcon.Information) == DialogResult.Yes))
                 {
                     // Process.Start opens the file with the program associated with .rtf in the
@@ -284,10 +292,10 @@ namespace NetControlEx
         {
             if (rtxProjectDescription.SelectionFont != null)
             {
-                // Only family and size are carried over, so the style of the selection becomes
-                // regular. Nothing happens when the selection mixes fonts and SelectionFont is
+                // Size and style of the selection are carried over to the new family. Nothing
+                // happens when the selection mixes fonts and SelectionFont is
                 // null.
-                rtxProjectDescription.SelectionFont = new System.Drawing.Font(tsrCboFontName.Text, rtxProjectDescription.SelectionFont.Size);
+                rtxProjectDescription.SelectionFont = new System.Drawing.Font(tsrCboFontName.Text, rtxProjectDescription.SelectionFont.Size, rtxProjectDescription.SelectionFont.Style);
             }
         }
 
@@ -325,9 +333,10 @@ namespace NetControlEx
             // Sizes below 4 points are raised to 4. For example, typing "2" applies a 4 point
             // font.
             if (fontSize < 4) fontSize = 4;
-            // The Font(string, float) constructor yields a regular style, so bold, italic and
-            // underline on the selection are dropped whenever the size changes.
-            rtxProjectDescription.SelectionFont = new System.Drawing.Font(tsrCboFontName.Text, fontSize);
+            // The style of the selection is kept when the size changes. A selection that mixes
+            // fonts gets a regular style.
+            System.Drawing.FontStyle fontStyle = rtxProjectDescription.SelectionFont != null ? rtxProjectDescription.SelectionFont.Style : System.Drawing.FontStyle.Regular;
+            rtxProjectDescription.SelectionFont = new System.Drawing.Font(tsrCboFontName.Text, fontSize, fontStyle);
         }
 
         /// <summary>

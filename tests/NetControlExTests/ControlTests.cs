@@ -53,6 +53,16 @@ namespace NetControlExTests
                 size.Text = "小二";
                 text.Select(1, 1);
                 Assert.Equal(18f, text.SelectionFont.Size);
+
+                // Moving into bold text and changing its size keeps it bold.
+                text.Text = "编制说明";
+                text.SelectAll();
+                text.SelectionFont = new System.Drawing.Font(text.SelectionFont, System.Drawing.FontStyle.Bold);
+                text.Select(1, 2);
+                size.Text = "五号";
+                text.Select(2, 1);
+                Assert.Equal(10.5f, text.SelectionFont.Size);
+                Assert.True(text.SelectionFont.Bold);
             }
         }
     }
