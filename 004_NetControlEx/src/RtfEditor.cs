@@ -304,9 +304,9 @@ namespace NetControlEx
         /// </summary>
         private void tsrCboFontSize_KeyPress(object sender, KeyPressEventArgs e)
         {
-            // Only digits and backspace (code 8) are accepted. A point, and so a fractional size
+            // Only digits and backspace are accepted. A point, and so a fractional size
             // like 10.5, cannot be typed and is only reachable through the named sizes.
-            if (!(Regex.IsMatch(e.KeyChar.ToString(), "^\\d+$") || (Convert.ToInt32(e.KeyChar) == 8)))
+            if (!(Regex.IsMatch(e.KeyChar.ToString(), "^\\d+$") || (e.KeyChar == (char)Keys.Back)))
             {
                 e.Handled = true;
             }

@@ -168,14 +168,14 @@ Public Class PhysicalQuantityReport
         Me.tlcWiringQuantity.Format.Format = New QuantityFormat
     End Sub
     Private Sub ricboFactor_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ricboFactor.KeyPress
-        ' The factor editor accepts digits, one decimal point and backspace (code 8). Every other
+        ' The factor editor accepts digits, one decimal point and backspace. Every other
         ' typed key, including a minus sign, is swallowed.
         If e.KeyChar = Convert.ToChar(".") Then
             Dim cmf As ComboBoxEdit = CType(sender, ComboBoxEdit)
             If cmf.Text.Contains(".") Then
                 e.Handled = True
             End If
-        ElseIf Not IsNumeric(e.KeyChar) AndAlso Not Convert.ToInt32(e.KeyChar) = 8 Then '退格键
+        ElseIf Not IsNumeric(e.KeyChar) AndAlso Not Convert.ToInt32(e.KeyChar) = Keys.Back Then '退格键
             e.Handled = True
         End If
     End Sub
