@@ -46,15 +46,13 @@ Public Class ElecSystemEditor
                     specialityType2node.Add(item.Text, item)
                 Next
 
-                ' The local named dtElecCircuit receives the power box rows and dtElecPowerBox
-                ' receives the circuit rows. The constructor takes the boxes first, then the
-                ' circuits ordered by Pid and ID.
-                Dim dtElecCircuit As DataTable = AzDB.GetTableBySql(Me.DataDB, "Select * From Az_Elec_PowerBox Order By ID")
-                Dim dtElecPowerBox As DataTable = AzDB.GetTableBySql(Me.DataDB, "Select * From Az_Elec_Circuit Order By Pid,ID")
+                ' The constructor takes the boxes first, then the circuits ordered by Pid and ID.
+                Dim dtElecPowerBox As DataTable = AzDB.GetTableBySql(Me.DataDB, "Select * From Az_Elec_PowerBox Order By ID")
+                Dim dtElecCircuit As DataTable = AzDB.GetTableBySql(Me.DataDB, "Select * From Az_Elec_Circuit Order By Pid,ID")
 
-                Me.dtElecCircuit = New ElectricCircuitTable(dtElecCircuit, dtElecPowerBox)
-                dtElecPowerBox.Dispose()
+                Me.dtElecCircuit = New ElectricCircuitTable(dtElecPowerBox, dtElecCircuit)
                 dtElecCircuit.Dispose()
+                dtElecPowerBox.Dispose()
 
                 For Each item As GardaTro.Electrical.ElectricPowerBoxData In Me.dtElecCircuit.ItemPowerBoxs
                     ' Only boxes of the current KindProjId are shown, so KindProjId must be set
