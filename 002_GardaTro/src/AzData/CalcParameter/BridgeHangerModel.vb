@@ -131,8 +131,8 @@ Public Class BridgeHangerDataA
             Dim symbolDic As New Dictionary(Of String, String)
             ' Every symbol is replaced by 1, so only syntax and symbol names are checked, not
             ' values. Two symbols with the same name make Dictionary.Add throw.
-            For Each ofS As FormulaSymbol In Symbols
-                symbolDic.Add(ofS.Name, "1")
+            For Each symbol As FormulaSymbol In Symbols
+                symbolDic.Add(symbol.Name, "1")
             Next
             Dim valueNew As String = value
             Dim v As Double = 0

@@ -86,22 +86,22 @@ Namespace AzData.CalcParameter
         ''' <returns>添加项的索引号</returns>
         Public Function Add(systemType As AzEnum.AzSystemType) As Integer
             Dim factorItem As New ConduitHangerDataB
-            Dim buma As ConduitHangerSystemB = Me.GetSystemData(systemType)
-            If buma Is Nothing Then
-                buma = New ConduitHangerSystemB
-                buma.SystemType = systemType
-                Me._dataItems.Add(buma)
-            ElseIf buma.HangerFactorItem.Count > 0 Then
+            Dim systemData As ConduitHangerSystemB = Me.GetSystemData(systemType)
+            If systemData Is Nothing Then
+                systemData = New ConduitHangerSystemB
+                systemData.SystemType = systemType
+                Me._dataItems.Add(systemData)
+            ElseIf systemData.HangerFactorItem.Count > 0 Then
                 ' A new row takes the largest diameter plus 10, e.g. rows 50 and 100 give 110; the
                 ' first row of a system keeps the default diameter.
-                Dim maxValue As Integer = buma.HangerFactorItem.Max(Function(dataObj As ConduitHangerDataB) dataObj.Diameter)
+                Dim maxValue As Integer = systemData.HangerFactorItem.Max(Function(dataObj As ConduitHangerDataB) dataObj.Diameter)
                 maxValue += 10
                 UShort.TryParse(maxValue.ToString(), factorItem.Diameter)
             End If
-            buma.HangerFactorItem.Add(factorItem)
+            systemData.HangerFactorItem.Add(factorItem)
             ' The index is within this system's list only and no longer holds after Sort reorders
             ' it.
-            Return buma.HangerFactorItem.Count - 1
+            Return systemData.HangerFactorItem.Count - 1
         End Function
 
         ''' <summary>
