@@ -51,8 +51,7 @@ Namespace AzData.CalcParameter
                         symbolValues.Add(symbol.Name, "1")
                     Next
                     Dim result As Double = 0
-                    Dim msg As String = value
-                    If StrOperate.CalcSimpleStrValue3(msg, result, symbolValues) Then
+                    If StrOperate.CalcSimpleStrValue3(value, result, symbolValues) Then
                         _formula = value
                     Else
                         MessageBox.Show("计算公式有误，检查是否存在未定义的符号或不合法的运算符组合。", "提示")

@@ -134,9 +134,8 @@ Public Class BridgeHangerDataA
             For Each symbol As FormulaSymbol In Symbols
                 symbolDic.Add(symbol.Name, "1")
             Next
-            Dim valueNew As String = value
             Dim v As Double = 0
-            If StrOperate.CalcSimpleStrValue3(valueNew, v, symbolDic) Then
+            If StrOperate.CalcSimpleStrValue3(value, v, symbolDic) Then
                 Me._formula = value
             Else
                 MessageBox.Show("计算公式有误，检查是否存在未定义的符号或不合法的运算符组合。", "提示")
