@@ -30,9 +30,9 @@ Module Module1
             Return 0
         End If
 
-        If File.Exists(cmdArgs(1)) Then File.Delete(cmdArgs(1))
-        Console.WriteLine("正在进行数据缓存压缩…")
         Try
+            If File.Exists(cmdArgs(1)) Then File.Delete(cmdArgs(1))
+            Console.WriteLine("正在进行数据缓存压缩…")
             ' The ZIP is only complete once the package is disposed, so the success message comes
             ' after End Using, and errors while closing still reach the Catch.
             Using zipPack As Package = Package.Open(cmdArgs(1), FileMode.Create)
@@ -41,7 +41,7 @@ Module Module1
                 For Each srcFilename As String In fileList
                     ' Every file sits directly in cmdArgs(0), so the directory part becomes "" and
                     ' the part name is "/" plus the file name, e.g. "/ProjDB.tmp".
-                    destFilename = Path.GetDirectoryName(srcFilename).Replace(cmdArgs(0), "") & "/" + Path.GetFileName(srcFilename)
+                    destFilename = Path.GetDirectoryName(srcFilename).Replace(Path.GetDirectoryName(Path.Combine(cmdArgs(0), Path.GetFileName(srcFilename))), "") & "/" + Path.GetFileName(srcFilename)
 
                     ' CreatePartUri accepts only a relative URI and returns the part name inside
                     ' the package.
