@@ -147,6 +147,11 @@ Public Class BillQuotaQuantityReport
 
     Private Sub gvwBillItem_FocusedRowChanged(sender As Object, e As DevExpress.XtraGrid.Views.Base.FocusedRowChangedEventArgs) Handles gvwBillItem.FocusedRowChanged
         Dim billItem As BillItemData = CType(gvwBillItem.GetRow(e.FocusedRowHandle), BillItemData)
+        If billItem Is Nothing Then
+            gcWorkContent.DataSource = Nothing
+            gcItemCharacter.DataSource = Nothing
+            Exit Sub
+        End If
         gcWorkContent.DataSource = billItem.WorkContents
         gcItemCharacter.DataSource = billItem.WorkCharacters
     End Sub
@@ -200,7 +205,7 @@ Public Class BillQuotaQuantityReport
 
         tlBillAndQuota.ExpandAll()
         Dim newNode As DevExpress.XtraTreeList.Nodes.TreeListNode = tlBillAndQuota.FindNodeByKeyID(parentID)
-        If radAddQuota.Checked Then
+        If radAddQuota.Checked OrElse (radInsertQuota.Checked AndAlso itemData.IsBillItem) Then
             ' A bill with no children after the add is focused itself. Otherwise the last child,
             ' the appended quota, is focused.
             If newNode.Nodes.Count = 0 Then
@@ -333,6 +338,7 @@ Public Class BillQuotaQuantityReport
     End Sub
 
     Private Sub tsrResetBillCode_Click(sender As Object, e As EventArgs) Handles tsrResetBillCode.Click, tsrMnuResetBillCode.Click
+        If DataSource Is Nothing Then Exit Sub
         DataSource.ResetBillItemCode()
         ' Refresh only repaints, which is enough for the renumbered serials drawn in the
         ' indicator.
