@@ -112,6 +112,7 @@ Public Class ElecParameterEdit
             ' The new row copies the material of the focused row, and the handle Add returns
             ' becomes the focused row.
             Dim row As PipeDiameterDataA = gvwPipeDiameter.GetRow(Me.gvwPipeDiameter.FocusedRowHandle)
+            If row Is Nothing Then Return
             gvwPipeDiameter.FocusedRowHandle = DataSource.PipeDiameter.AddByMaterial(row.PipeMaterial)
             gvwPipeDiameter.RefreshData()
 
