@@ -121,7 +121,7 @@ Public Class HvacParameterEdit
                 End If
             Case "风管支架"
                 ' In this tree, level 0 is the cross-section and the children are materials.
-                If tvwAirDuctHanger.SelectedNode.Level = 0 Then
+                If tvwAirDuctHanger.SelectedNode Is Nothing OrElse tvwAirDuctHanger.SelectedNode.Level = 0 Then
                     MessageBox.Show(Me, "选择要添加风管支架系数的风管材质节点。", "提示", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Else
                     Dim nodMaterial = tvwAirDuctHanger.SelectedNode
@@ -230,13 +230,13 @@ Public Class HvacParameterEdit
             MessageBox.Show("风管材质名称不能为空。", "提示", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
             Dim exists = False
-            ' The trimmed label is upper-cased and then compared exactly with node text. The
+            ' The trimmed label is upper-cased and then compared with node text ignoring case. The
             ' edited node is in the same collection, so its own upper-cased name counts as
             ' existing.
             Dim label = UCase(e.Label.Trim)
             ' Only root nodes are checked, so material names must be unique across the whole tree.
             For Each tnode As TreeNode In e.Node.TreeView.Nodes
-                If tnode.Text = label Then
+                If String.Equals(tnode.Text, label, StringComparison.OrdinalIgnoreCase) Then
                     exists = True
                     Exit For
                 End If
@@ -323,7 +323,7 @@ Public Class HvacParameterEdit
             ' Only siblings are checked, so one material name may appear under several
             ' cross-sections.
             For Each tnode As TreeNode In e.Node.Parent.Nodes
-                If tnode.Text = label Then
+                If String.Equals(tnode.Text, label, StringComparison.OrdinalIgnoreCase) Then
                     exists = True
                     Exit For
                 End If
