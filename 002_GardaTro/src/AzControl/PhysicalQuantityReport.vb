@@ -412,9 +412,9 @@ Public Class PhysicalQuantityReport
         If Me.lisFilterDataObj IsNot Nothing Then
             Me.lisFilterDataObj.Clear()
         End If
-        ' The filter gets the space-separated terms. A node matches when any one term occurs in
-        ' its name, formula, wiring model or remark.
-        Dim iter As New PhysicalDataFilter(conditions)
+        ' The filter gets the space-separated terms and their multiplication-sign forms. A node
+        ' matches when any one term occurs in its name, formula, wiring model or remark.
+        Dim iter As New PhysicalDataFilter(lisCondition.ToArray())
         Me.tlPhyiscalQuantity.NodesIterator.DoOperation(iter)
         Me.lisFilterDataObj = iter.Result
 
