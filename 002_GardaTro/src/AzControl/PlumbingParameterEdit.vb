@@ -138,10 +138,10 @@ Public Class PlumbingParameterEdit
         ElseIf Me.tacPlumbingParam.SelectedTab.Text = "管道保温厚度" Then
             Dim systemType As AzSystemType = [Enum].Parse(GetType(AzSystemType), Me.tvwConduitInsulateThickness.SelectedNode.Text)
             Dim rowHandle As Integer = DataSource.ConduitInsulateThickness.Add(systemType)
+            If Me.gcConduitInsulateThickness.DataSource Is Nothing Then
+                Me.gcConduitInsulateThickness.DataSource = DataSource.ConduitInsulateThickness.GetSystemData(systemType).InsulateThicknessItem
+            End If
             Me.gvwConduitInsulateThickness.FocusedRowHandle = rowHandle
-            ' A system without rows showed no list: the first Add made one, so bind it (as the
-            ' HVAC editor does), or the new row stays out of sight.
-            If Me.gcConduitInsulateThickness.DataSource Is Nothing Then Me.gcConduitInsulateThickness.DataSource = DataSource.ConduitInsulateThickness.GetSystemData(systemType).InsulateThicknessItem
             Me.gvwConduitInsulateThickness.RefreshData()
         End If
     End Sub
@@ -248,9 +248,9 @@ Public Class PlumbingParameterEdit
                 For Each childNode As TreeNode In e.Node.Parent.Nodes
                     ' The node being edited is also in Parent.Nodes. Renaming a material to its
                     ' own current text, after trimming and upper-casing, is therefore reported as
-                    ' already existing. The comparison is case-sensitive against the stored node
+                    ' already existing. The comparison is against the upper-cased stored node
                     ' texts.
-                    If childNode.Text = materialName Then
+                    If UCase(childNode.Text) = materialName Then
                         exist = True
                         Exit For
                     End If
