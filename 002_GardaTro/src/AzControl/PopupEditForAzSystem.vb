@@ -89,6 +89,7 @@ Public Class PopupEditForAzSystem
             If _dataSource Is Nothing OrElse _dataSource.Rows.Count = 0 Then
                 _curSystemId = 0
                 _oldSystemId = 0
+                tvwSystem.Nodes.Clear()
 
                 If tvwSystem.CheckBoxes Then
                     Me.Text = "未选择"
