@@ -23,8 +23,9 @@ Partial Class SumQuantityReport
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Me.gcSumQuantity = New DevExpress.XtraGrid.GridControl()
-        Me.cmsSumQuantity = New System.Windows.Forms.ContextMenuStrip()
+        Me.cmsSumQuantity = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.tsrMnuExpandGroup = New System.Windows.Forms.ToolStripMenuItem()
         Me.tsrMnuCollapseGroup = New System.Windows.Forms.ToolStripMenuItem()
         Me.gvwSumQuantity = New DevExpress.XtraGrid.Views.Grid.GridView()
