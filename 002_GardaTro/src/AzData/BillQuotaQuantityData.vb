@@ -89,6 +89,7 @@ Public Class BillQuotaQuantityData
                     Return Me._sumQuanity.BillData.ItemCode & billSerialNum.ToString("000")
                 End If
             Else
+                If _quotaItem Is Nothing Then Return String.Empty
                 Return _quotaItem.ItemCode
             End If
         End Get
