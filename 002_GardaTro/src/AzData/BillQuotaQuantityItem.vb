@@ -98,6 +98,11 @@ Public Class BillQuotaQuantityItem
         Me.itemSerialId = 0
         Me.billItemCount = 0
         Me.emptyBillCount = 0
+        For Each quantityObj In Me.lisQuantity
+            If Not quantityObj.IsBillItem Then Continue For
+            RemoveHandler quantityObj.SumQuantity.BillItemChanged, AddressOf Me.SumQuantityData_BillItemChanged
+            RemoveHandler quantityObj.SumQuantity.QuotaItemChanged, AddressOf Me.SumQuantityData_QuotaItemChanged
+        Next
         Me.lisQuantity.Clear()
         Me.dicBillCodeCounter.Clear()
     End Sub
