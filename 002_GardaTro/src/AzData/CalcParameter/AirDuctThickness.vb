@@ -374,12 +374,12 @@ Namespace AzData.CalcParameter
             Dim tmpThickness As New AirDuctThicknessDataA
             Dim tmpPressure As AirDuctThicknessPressureA = tmpData.GetPressureData(pressureLevel)
 
-            ' A new pressure level gets one item with the defaults 0–4000 and 0.5.
+            ' A new or empty pressure level gets one item with the defaults 0–4000 and 0.5.
             If tmpPressure Is Nothing Then
                 tmpPressure = New AirDuctThicknessPressureA
                 tmpPressure.PressureLevel = pressureLevel
                 tmpData.PressureItems.Add(tmpPressure)
-            Else
+            ElseIf tmpPressure.ThicknessItem.Count > 0 Then
                 ' The new range continues past the highest EndSize. With a maximum EndSize of 630
                 ' and a maximum thickness of 0.75, the new item is 630–730 at 1.25.
                 Dim intMaxEndSize As Integer = tmpPressure.ThicknessItem.Max(Function(dataObj) dataObj.EndSize)
