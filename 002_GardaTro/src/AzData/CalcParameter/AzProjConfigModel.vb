@@ -105,7 +105,7 @@ Public MustInherit Class AzProjConfigModel
     ''' </summary>
     Private ReadOnly Property ContainsListCollection As Boolean Implements System.ComponentModel.IListSource.ContainsListCollection
         Get
-            Return True
+            Return False
         End Get
     End Property
 
@@ -133,10 +133,11 @@ Public MustInherit Class AzProjConfigModel
     '''  此方法是可序列化的对象用其自定义序列化生成其对象从中重新创建数据流格式
     ''' </summary>
     Private Sub ReadXml(reader As System.Xml.XmlReader) Implements System.Xml.Serialization.IXmlSerializable.ReadXml
-        If Not reader.Read Then
+        Me.CodeName = reader.GetAttribute("CodeName")
+        Dim isEmpty As Boolean = reader.IsEmptyElement
+        If Not reader.Read OrElse isEmpty Then
             Return
         End If
-        Me.CodeName = reader.GetAttribute("CodeName")
         ' ReadXml and WriteXml name item elements by the item type's XmlRoot, while ReadXmlNode
         ' and WriteXmlNode use their own element names. The two formats cannot read each other's
         ' output.
