@@ -222,6 +222,16 @@ Public Class BridgeHangerModelA
             Return -1
         End If
         Dim dataObj As BridgeHangerDataA = _dataItems.Item(0).Clone
+        If dataObj.Symbols IsNot Nothing Then
+            Dim symbolsNew(dataObj.Symbols.Length - 1) As FormulaSymbol
+            For index As Integer = 0 To dataObj.Symbols.Length - 1
+                symbolsNew(index) = New FormulaSymbol()
+                symbolsNew(index).Name = dataObj.Symbols(index).Name
+                symbolsNew(index).Description = dataObj.Symbols(index).Description
+                symbolsNew(index).Factor = dataObj.Symbols(index).Factor
+            Next
+            dataObj.Symbols = symbolsNew
+        End If
         Dim m_endSize As Integer = Aggregate temp In _dataItems Into Max(temp.EndSize)
         ' EndSize must be set before StartSize because the copied row's end can lie below the new
         ' start. A largest end above 65435 overflows UShort and throws.
