@@ -79,15 +79,17 @@ Public Class ConvertFormula
                 Me.FormatType = nodeXml.GetAttribute("参数类型")
             End If
 
-            ' Formula is set before Symbols is rebuilt. On a new object it is stored without the
-            ' symbol check, and on a reused object it is checked against the old symbols.
+            ' Formula is set before Symbols is rebuilt. Symbols is cleared first, so it is stored
+            ' without the symbol check on both new and reused objects.
+            Symbols = Nothing
             Me.Formula = nodeXml.GetAttribute("Formula")
 
-            ' Every child is taken as a Symbol element, and no children gives an empty array. A
-            ' missing or non-numeric Factor throws, and the method returns False.
-            ReDim Symbols(nodeXml.ChildNodes.Count - 1)
-            For i As Integer = 0 To nodeXml.ChildNodes.Count - 1
-                Dim xmlSymbol As System.Xml.XmlElement = nodeXml.ChildNodes(i)
+            ' Every child element is taken as a Symbol element, and no child elements gives an empty
+            ' array. A missing or non-numeric Factor throws, and the method returns False.
+            Dim childElements As System.Xml.XmlElement() = nodeXml.ChildNodes.OfType(Of System.Xml.XmlElement)().ToArray()
+            ReDim Symbols(childElements.Length - 1)
+            For i As Integer = 0 To childElements.Length - 1
+                Dim xmlSymbol As System.Xml.XmlElement = childElements(i)
 
                 Symbols(i) = New FormulaSymbol
                 Symbols(i).Name = xmlSymbol.GetAttribute("Name")
