@@ -87,7 +87,7 @@ Public Class PipeDiameterDataA
 
             '检测是否只有一个配线数的识别格式
             If Regex.IsMatch(value, "^\d+$") Then
-                If CType(value, Integer) < 1 Then
+                If Regex.IsMatch(value, "^0+$") Then
                     MessageBox.Show("配线根数必须是大于等于1的整数", "提示")
                     Return
                 End If
