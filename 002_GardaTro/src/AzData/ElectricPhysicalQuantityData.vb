@@ -334,10 +334,9 @@ Namespace AzData
                 Dim userDt As PhysicalUserData = MyBase.GetUserData()
                 If userDt Is Nothing Then
                     '基类数据没有发生变化
-                    If Me._reserve > 0.0# OrElse Math.Abs(Me._factor - 1.0) > 0.1 Then
-                        ' User data is created only when reserve is above 0 or factor is more than
-                        ' 0.1 away from 1. A factor of 1.05 with reserve 0 gives Nothing, so that
-                        ' factor is not kept. Unit is passed as "", which SetUserData ignores
+                    If Me._reserve > 0.0# OrElse Me._factor <> 1.0# Then
+                        ' User data is created only when reserve is above 0 or factor differs
+                        ' from 1. Unit is passed as "", which SetUserData ignores
                         ' through the Unit setter.
                         userDt = New PhysicalUserData(Me.Multiple, Me._reserve, Me._factor, "", Me.Remark)
                     End If
