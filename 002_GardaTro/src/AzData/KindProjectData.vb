@@ -644,6 +644,10 @@ Public Class KindProjectData
         ' When parsing fails, Enum.TryParse resets the category to the enum's zero value instead
         ' of keeping the current one.
         [Enum].TryParse(nodeData.GetAttribute("SpecialityCategory"), _specialityCategory)
+        Dim sumLevel As AzReportPhysicalSumLevel
+        If [Enum].TryParse(nodeData.GetAttribute("PhysicalSumLevel"), sumLevel) Then
+            _physicalSumLevel = sumLevel
+        End If
         Dim nodeUserComponentBill As XmlNode = nodeData.SelectSingleNode("./UserComponentBillItem")
         ' Add is used here, so this must run once on a new instance. A repeated PropertyId throws.
         For Each nodeUCB As XmlElement In nodeUserComponentBill.ChildNodes
@@ -653,7 +657,7 @@ Public Class KindProjectData
         Dim nodeComponentQuota As XmlNode = nodeData.SelectSingleNode("./UserComponentQuotaItem")
         For Each nodeUQB As XmlElement In nodeComponentQuota.ChildNodes
             Dim mulQuotaId As String = nodeUQB.GetAttribute("QuotaId")
-            Dim quotaId() As String = mulQuotaId.Split(","c)
+            Dim quotaId() As String = mulQuotaId.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
             Dim quotaArray(quotaId.Length - 1) As Integer
             For index As Integer = 0 To quotaId.Length - 1
                 quotaArray(index) = CType(quotaId(index), Integer)
@@ -786,7 +790,7 @@ Public Class KindProjectData
                 End If
                 sysData = dicSystemData(lisSysParentId(index))
                 ' A system with ParentId 0 becomes a root row with no parent.
-                If sysData.ParentId = 0 OrElse dicSystemData.ContainsKey(lisSysParentId(index)) = False Then
+                If sysData.ParentId = 0 OrElse dicSystemData.ContainsKey(sysData.ParentId) = False Then
                     If _specialityCategory = AzSpecialityCategory.电气工程 Then
                         dicSysPhsicalData.Add(lisSysParentId(index), New ElectricPhysicalQuantityData(systemPhysicalItem, sysData, Nothing))
                     Else
