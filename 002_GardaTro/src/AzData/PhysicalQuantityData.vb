@@ -372,11 +372,11 @@ Namespace AzData
         ''' </summary>
         ''' <remarks></remarks>
         Friend Overridable Sub RefreshData(ByVal calcDigit As Byte)
-            ' With no quantities, Formula and Subtotal are reset, but Total is not reset here and
-            ' keeps its previous value.
+            ' With no quantities, Formula, Subtotal and Total are reset.
             If lisQuantityData.Count = 0 Then
                 Me._formula = ""
                 Me._subtotal = 0.0#
+                Me._total = 0.0#
                 Return
             End If
             ' Quantities are grouped by their own set count, then identical formulas are counted.
