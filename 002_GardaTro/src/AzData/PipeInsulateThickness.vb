@@ -170,14 +170,14 @@ Partial Public Class PipeInsulateThicknessTableA : Inherits AzCalculateParamTabl
     End Function
 
     ''' <summary>
-    ''' Sorting first makes the result independent of row order. Fields are joined without
-    ''' separators: 0, "100", 20 give "010020".
+    ''' Sorting first makes the result independent of row order. Fields are joined with
+    ''' separators: 0, "100", 20 give "0|100|20;".
     ''' </summary>
     Protected Overrides Function GetHashCodeByString() As Integer
         Rows.Sort()
         Dim result As String = ""
         For Each row As PipeInsulateThicknessDataA In Me.Rows
-            result &= row.StartSize & row.EndSize & row.InsulateThickness
+            result &= row.StartSize & "|" & row.EndSize & "|" & row.InsulateThickness & ";"
         Next
         Return result.GetHashCode()
     End Function
