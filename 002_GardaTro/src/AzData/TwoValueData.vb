@@ -70,9 +70,9 @@ Namespace AzData
 
         Public Overrides Sub ReadXmlNode(nodeXml As Xml.XmlElement, ParamArray propertyName() As String)
             Dim nodeErr As Xml.XmlElement = nodeXml.FirstChild
-            ' Only the first child is checked, and an empty node has no first child. On failure
-            ' the existing rows are kept.
-            If Not (nodeErr.HasAttribute(propertyName(0))) OrElse Not (nodeErr.HasAttribute(propertyName(1))) Then
+            ' Only the first child is checked, and an empty node loads as an empty table. On
+            ' failure the existing rows are kept.
+            If nodeErr IsNot Nothing AndAlso (Not (nodeErr.HasAttribute(propertyName(0))) OrElse Not (nodeErr.HasAttribute(propertyName(1)))) Then
                 MessageBox.Show("XML数据源架构不符合预期，无法正确加载数据", "提示", MessageBoxButtons.OK,
                                 MessageBoxIcon.Warning)
                 Return
@@ -123,7 +123,7 @@ Namespace AzData
 
             Dim strTmp As String = ""
             For Each tmp In Rows
-                strTmp &= tmp.Value1 & tmp.Value2
+                strTmp &= tmp.Value1 & "," & tmp.Value2 & ";"
             Next
 
             Return strTmp.GetHashCode
