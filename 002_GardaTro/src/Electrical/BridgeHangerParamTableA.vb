@@ -14,7 +14,7 @@ Namespace Electrical
             Dim rootNode As XmlElement = nodeXml.FirstChild
             ' Only the first child is checked for the four attributes. Loaded rows are appended to
             ' any rows already present.
-            If rootNode.HasAttribute("SizeType") AndAlso rootNode.HasAttribute("StartSize") AndAlso rootNode.HasAttribute("EndSize") AndAlso rootNode.HasAttribute("Formula") Then
+            If rootNode Is Nothing OrElse (rootNode.HasAttribute("SizeType") AndAlso rootNode.HasAttribute("StartSize") AndAlso rootNode.HasAttribute("EndSize") AndAlso rootNode.HasAttribute("Formula")) Then
                 _parameterType = nodeXml.GetAttribute("参数类型")
                 For Each child As XmlElement In nodeXml.ChildNodes
                     Rows.Add(New BridgeHangerParamDataA(child))
