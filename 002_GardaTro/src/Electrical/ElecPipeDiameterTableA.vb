@@ -48,7 +48,7 @@ Namespace Electrical
             ' Only the first child is checked for the four attributes. If the check fails, the
             ' current rows stay untouched.
             Dim tempNode As XmlElement = nodeXml.FirstChild
-            If tempNode.HasAttribute("Material") AndAlso tempNode.HasAttribute("WiringArea") AndAlso tempNode.HasAttribute("WiringCount") AndAlso tempNode.HasAttribute("Value") Then
+            If tempNode Is Nothing OrElse (tempNode.HasAttribute("Material") AndAlso tempNode.HasAttribute("WiringArea") AndAlso tempNode.HasAttribute("WiringCount") AndAlso tempNode.HasAttribute("Value")) Then
                 Rows.Clear()
                 _parameterType = nodeXml.GetAttribute("参数类型")
                 For Each child As XmlElement In nodeXml.ChildNodes
