@@ -310,12 +310,13 @@ Namespace Electrical
                     MessageBox.Show("【配线规格2】值不能为空，请先设置【配线规格2】值", "提示", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Return
                 End If
-                If Byte.Parse(value) = 0 Then
+                Dim count As Byte
+                If Byte.TryParse(value, count) = False OrElse count = 0 Then
                     MessageBox.Show("【配线根数2】值必须为大于0的整数", "提示", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Return
                 End If
-                ' Byte.Parse throws OverflowException for digit strings above 255, such as "300".
-                _wiringCount2 = Byte.Parse(value)
+                ' Digit strings above 255, such as "300", are rejected above in the same way as 0.
+                _wiringCount2 = count
                 If Me.DataState = AzEnum.DataState.Unchanged Then Me.DataState = AzEnum.DataState.Modified
             End Set
         End Property
@@ -522,6 +523,8 @@ Namespace Electrical
                     _reserveValue = 0
                 ElseIf Regex.IsMatch(value.Trim, "^\d+(\.\d+)?$") Then
                     _reserveValue = Double.Parse(value)
+                Else
+                    Return
                 End If
                 If Me.DataState = AzEnum.DataState.Unchanged Then Me.DataState = AzEnum.DataState.Modified
             End Set
@@ -545,16 +548,18 @@ Namespace Electrical
                 If Me.SlackFactor = value Then Return
                 If String.IsNullOrEmpty(value) Then
                     _slackFactor = 0.0
-                    Me.IsUseSlackFactor = False
+                    _isUseSlack = False
                 ElseIf Regex.IsMatch(value.Trim(), "^\d+(\.\d+)?$") Then
                     ' The field is assigned before IsUseSlackFactor is set, so the setter sees a
                     ' non-zero factor and keeps it instead of filling in its default.
                     _slackFactor = Double.Parse(value)
                     If _slackFactor = 0.0 Then
-                        Me.IsUseSlackFactor = False
+                        _isUseSlack = False
                     Else
                         Me.IsUseSlackFactor = True
                     End If
+                Else
+                    Return
                 End If
                 If Me.DataState = AzEnum.DataState.Unchanged Then Me.DataState = AzEnum.DataState.Modified
             End Set
