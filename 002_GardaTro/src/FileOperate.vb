@@ -11,7 +11,7 @@ Public Class FileOperate
         If Not File.Exists(filePath) Then
             Return ""
         End If
-        Dim fileStream As New FileStream(filePath, FileMode.Open)
+        Dim fileStream As New FileStream(filePath, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
         Dim provider As New MD5CryptoServiceProvider
         Dim hData As Byte() = provider.ComputeHash(fileStream)
         fileStream.Close()
