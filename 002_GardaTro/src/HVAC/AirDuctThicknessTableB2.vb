@@ -28,7 +28,9 @@ Public Class AirDuctThicknessTableB2
             Dim rowObj As AirDuctThicknessDataB2 = Nothing
             Dim dicRowKey As New Dictionary(Of String, AirDuctThicknessDataB2)
             Me._materialKeyWord = nodeXml.GetAttribute("KeyWord")
-            For Each ductSize As XmlElement In nodeXml.ChildNodes()
+            For Each childNode As XmlNode In nodeXml.ChildNodes()
+                Dim ductSize As XmlElement = TryCast(childNode, XmlElement)
+                If ductSize Is Nothing Then Continue For
                 key = String.Concat(ductSize.GetAttribute("StartSize"), ",", ductSize.GetAttribute("EndSize"))
                 If dicRowKey.ContainsKey(key) = True Then
                     rowObj = dicRowKey(key)
