@@ -56,6 +56,12 @@ Namespace Plumbing
         ''' </summary>
         Public Overrides Sub ReadXmlNode(nodeXml As System.Xml.XmlElement, ParamArray propertyName() As String)
 
+            If nodeXml.FirstChild Is Nothing Then
+                Me._originHash = Me.GetHashCodeByString()
+                Me._parameterType = nodeXml.GetAttribute("参数类型")
+                Exit Sub
+            End If
+
             If Not CType(nodeXml.FirstChild, System.Xml.XmlElement).HasAttribute("KeyWord") Then
                 MessageBox.Show("XML数据源架构不符合预期，无法正确加载数据", "提示", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub
@@ -417,6 +423,8 @@ Namespace Plumbing
 
                     dicFireRatioNode(dataObj.FireRatio).AppendChild(dataNode)     '添加数据到节点中
                 Next
+
+                nodeXml.SetAttribute("参数类型", Me.ParameterType)
 
                 Return True
             Catch ex As Exception
