@@ -99,9 +99,9 @@ Public Class PipeConnectTypeTable
             Else
                 typeNode = doc.CreateElement("Material")
                 typeNode.SetAttribute("Name", typeObj.Material)
-                ' Every material written needs a KeyWord entry collected by ReadXmlNode. A missing
-                ' entry throws KeyNotFoundException.
-                typeNode.SetAttribute("KeyWord", dicKeyWord(typeObj.Material))
+                ' KeyWord comes from the entries collected by ReadXmlNode. A material with no
+                ' entry is written with an empty KeyWord.
+                typeNode.SetAttribute("KeyWord", If(dicKeyWord.ContainsKey(typeObj.Material), dicKeyWord(typeObj.Material), ""))
                 dicMaterial.Add(typeObj.Material, typeNode)
                 nodeXml.AppendChild(typeNode)
             End If
