@@ -236,11 +236,14 @@ Public Class DbClass
 
     Public Function QueryInterfacePara(ByVal sSql As String, ByRef pRowSet As DataSet, ByVal sErrInfo As String) As Boolean
         Dim bErr As Boolean = False
+        Dim bRetry As Boolean = False
+        Dim sBaseSql As String = sSql
         Do
             Try
                 Dim bSuccess As Boolean = False
                 Dim lIndex As Integer = 1
 
+                sSql = sBaseSql
                 oSqlCmd.Parameters.Clear()
                 For Each oValue As Object In SqlParameters
                     sSql = sSql.Substring(0, sSql.IndexOf("?")) & "@p" & lIndex & sSql.Substring(sSql.IndexOf("?") + 1)
@@ -265,6 +268,7 @@ Public Class DbClass
                     BeginTransaction()
                     If Not bErr Then
                         bErr = True
+                        bRetry = True
                         Continue Do
                     End If
                 End If
@@ -274,20 +278,28 @@ Public Class DbClass
                 MessageBox.Show(sErrInfo & ex.Message, "数据操作", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Return False
             Finally
-                ' Runs on every exit, so each call consumes the parameter list.
-                SqlParameters.Clear()
+                ' Runs on every exit but the one into the retry, so each call consumes the parameter
+                ' list.
+                If bRetry Then
+                    bRetry = False
+                Else
+                    SqlParameters.Clear()
+                End If
             End Try
         Loop
     End Function
 
     Public Function ExecSQLPara(ByVal sSql As String, ByVal bCommit As Boolean, ByVal sErrInfo As String, Optional ByVal CmdType As CommandType = CommandType.Text) As Boolean
         Dim bErr As Boolean = False
+        Dim bRetry As Boolean = False
+        Dim sBaseSql As String = sSql
         Do
             Try
 
                 Dim bSuccess As Boolean = False
 
                 Dim lIndex As Integer = 1
+                sSql = sBaseSql
                 oSqlCmd.Parameters.Clear()
                 For Each oValue As Object In SqlParameters
 
@@ -313,6 +325,7 @@ Public Class DbClass
 
                     If Not bErr Then
                         bErr = True
+                        bRetry = True
                         Continue Do
                     End If
                 End If
@@ -320,7 +333,11 @@ Public Class DbClass
                 MessageBox.Show(sErrInfo & ex.Message, "数据操作", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Return False
             Finally
-                SqlParameters.Clear()
+                If bRetry Then
+                    bRetry = False
+                Else
+                    SqlParameters.Clear()
+                End If
             End Try
         Loop
     End Function
