@@ -72,7 +72,7 @@ Namespace Electrical
             For Each row As BridgeHangerParamDataA In Rows
                 ' SizeType and the symbol table are left out, so changing them does not alter the
                 ' hash.
-                paraStr = paraStr & row.StartSize & row.EndSize & row.Formula & row.HangerType
+                paraStr = paraStr & row.StartSize & "|" & row.EndSize & "|" & row.Formula & "|" & row.HangerType & ";"
             Next
             Return paraStr.GetHashCode()
         End Function

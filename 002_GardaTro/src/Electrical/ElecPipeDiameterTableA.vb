@@ -89,9 +89,7 @@ Namespace Electrical
         Protected Overrides Function GetHashCodeByString() As Integer
             Dim paraStr As String = ""
             For Each row As ElecPipeDiameterDataA In Rows
-                ' Fields are joined without separators, so different rows can produce the same
-                ' string.
-                paraStr = paraStr & row.PipeMaterial & row.PipeDiameter & row.WiringCount & row.WiringArea
+                paraStr = paraStr & row.PipeMaterial & "|" & row.PipeDiameter & "|" & row.WiringCount & "|" & row.WiringArea & ";"
             Next
             Return paraStr.GetHashCode()
         End Function

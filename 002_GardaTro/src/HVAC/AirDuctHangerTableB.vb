@@ -266,9 +266,8 @@ Namespace HVAC
             Rows.Sort()
             Dim s As String = ""
             For Each d As AirDuctHangerDataB In Rows
-                ' Values are joined without separators, so start 1 with end "23" and start 12 with
-                ' end "3" both give "123". SizeType is not part of the hash.
-                s &= d.StartSize & d.EndSize & d.StartThickness & d.EndThickness & d.HangerFactor
+                ' Values are joined with separators. SizeType is not part of the hash.
+                s &= d.StartSize & "|" & d.EndSize & "|" & d.StartThickness & "|" & d.EndThickness & "|" & d.HangerFactor & ";"
             Next
 
             Return s.GetHashCode

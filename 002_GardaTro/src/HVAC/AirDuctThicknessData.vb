@@ -284,7 +284,7 @@ Namespace HVAC
             ' row index handed out earlier by AddRow.
             Rows.Sort()
             For Each dr As AirDuctThicknessDataA1 In Rows
-                origin &= dr.SizeRange & dr.CircleValue & dr.RecMiddleOrLowerPressure & dr.RecHightPressure & dr.DustValue
+                origin &= dr.SizeRange & "|" & dr.CircleValue & "|" & dr.RecMiddleOrLowerPressure & "|" & dr.RecHightPressure & "|" & dr.DustValue & ";"
             Next
 
             ' String hashes are only comparable within the same process; compare against
@@ -375,7 +375,7 @@ Namespace HVAC
             Dim origin As String = ""
             Rows.Sort()
             For Each dr As AirDuctThicknessDataA2 In Rows
-                origin &= dr.startSize & dr.EndSize & dr.CrossSection.ToString & dr.Categroy & dr.Thickness
+                origin &= dr.startSize & "|" & dr.EndSize & "|" & dr.CrossSection.ToString & "|" & dr.Categroy & "|" & dr.Thickness & ";"
             Next
 
             Return origin.GetHashCode
@@ -515,7 +515,7 @@ Namespace HVAC
             Dim origin As String = ""
             Rows.Sort()
             For Each dr As AirDuctThicknessDataA3 In Rows
-                origin &= dr.startSize & dr.EndSize & dr.LowerPressureValue & dr.CircleMiddlePressure & dr.RecMiddlePressure & dr.HightPressure & dr.DustValue
+                origin &= dr.startSize & "|" & dr.EndSize & "|" & dr.LowerPressureValue & "|" & dr.CircleMiddlePressure & "|" & dr.RecMiddlePressure & "|" & dr.HightPressure & "|" & dr.DustValue & ";"
             Next
 
             Return origin.GetHashCode
@@ -624,7 +624,7 @@ Namespace HVAC
             Dim origin As String = ""
             Rows.Sort()
             For Each dr As AirDuctThicknessDataA4 In Rows
-                origin &= dr.startSize & dr.EndSize & dr.CrossSection.ToString & dr.UnMiddlePressure & dr.MiddlePressure
+                origin &= dr.startSize & "|" & dr.EndSize & "|" & dr.CrossSection.ToString & "|" & dr.UnMiddlePressure & "|" & dr.MiddlePressure & ";"
             Next
 
             Return origin.GetHashCode

@@ -94,7 +94,7 @@ Public Class AirDuctThicknessTableB2
         Dim objStr As String = ""
 
         For Each sizeObj As AirDuctThicknessDataB2 In Rows
-            objStr = String.Concat(objStr, sizeObj.startSize, sizeObj.EndSize, sizeObj.UnHighPressure, sizeObj.HighPressure)
+            objStr = String.Concat(objStr, sizeObj.startSize, "|", sizeObj.EndSize, "|", sizeObj.UnHighPressure, "|", sizeObj.HighPressure, ";")
         Next
         Return objStr.GetHashCode
     End Function

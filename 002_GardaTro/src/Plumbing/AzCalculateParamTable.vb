@@ -168,8 +168,8 @@ Namespace Plumbing
             Dim strBin As String = ""
 
             For Each dataObj As PipeHangerDataC In Me.Rows
-                strBin += dataObj.Material & CStr(dataObj.Diameter) & dataObj.Insulation &
-                    dataObj.PipeType & dataObj.HangerFactor
+                strBin += dataObj.Material & "|" & CStr(dataObj.Diameter) & "|" & dataObj.Insulation & "|" &
+                    dataObj.PipeType & "|" & dataObj.HangerFactor & ";"
 
             Next
 
@@ -443,7 +443,7 @@ Namespace Plumbing
             Dim strBin As String = ""
 
             For Each dataObj As SprayPipeDiameterDataA In Me.Rows
-                strBin += CStr(dataObj.StartSprinklerCount) & CStr(dataObj.EndSprinklerCount) & CStr(dataObj.SprayPipeDiameter) & dataObj.FireRatio
+                strBin += CStr(dataObj.StartSprinklerCount) & "|" & CStr(dataObj.EndSprinklerCount) & "|" & CStr(dataObj.SprayPipeDiameter) & "|" & dataObj.FireRatio & ";"
             Next
 
             Return strBin.GetHashCode()

@@ -118,10 +118,10 @@ Public Class PipeConnectTypeTable
         Me.Rows.Sort()
         Dim objStr As New System.Text.StringBuilder
         For Each Data As PipeConnectTypeData In Me.Rows
-            objStr.Append(Data.Material)
-            objStr.Append(Data.StartSize.ToString)
-            objStr.Append(Data.EndSize)
-            objStr.Append(Data.ConnectType)
+            objStr.Append(Data.Material).Append("|")
+            objStr.Append(Data.StartSize.ToString).Append("|")
+            objStr.Append(Data.EndSize).Append("|")
+            objStr.Append(Data.ConnectType).Append(";")
         Next
         Return objStr.ToString.GetHashCode
     End Function

@@ -106,7 +106,7 @@ Public Class PipeHangerTableB
         Rows.Sort()
         Dim objStr As String = ""
         For Each dataObj As PipeHangerDataB In Rows
-            objStr = objStr & dataObj.SysType & dataObj.Diameter & dataObj.HangerFactor
+            objStr = objStr & dataObj.SysType & "|" & dataObj.Diameter & "|" & dataObj.HangerFactor & ";"
         Next
         Return objStr.GetHashCode
     End Function
