@@ -34,7 +34,8 @@ Public Class PipeHangerTableB
     ''' <remarks></remarks>
     Public Overrides Sub ReadXmlNode(nodeXml As XmlElement, ParamArray propertyName() As String)
         ' Only the first System element and its first Factor are checked for the expected
-        ' attributes.
+        ' attributes. A node with no children loads nothing.
+        If nodeXml.FirstChild Is Nothing Then Return
         If Not CType(nodeXml.FirstChild, XmlElement).HasAttribute("Name") Then
             MessageBox.Show("XML数据源架构不符合预期，无法正确加载数据", "提示", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Return

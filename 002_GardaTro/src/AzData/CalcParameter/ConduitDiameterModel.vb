@@ -97,9 +97,9 @@ Namespace AzData.CalcParameter
             Dim nodeData As Xml.XmlElement
             nodeData = CType(nodeXml.FirstChild, Xml.XmlElement)
             ' Only the first child is checked for DN and DE. A later child missing either makes
-            ' CDbl throw. A node with no children or a non-element first child throws instead of
-            ' returning False.
-            If Not (nodeData.HasAttribute("DN") AndAlso nodeData.HasAttribute("DE")) Then
+            ' CDbl throw. A node with no children adds no items, and a non-element first child
+            ' throws instead of returning False.
+            If nodeData IsNot Nothing AndAlso Not (nodeData.HasAttribute("DN") AndAlso nodeData.HasAttribute("DE")) Then
                 Return False
             End If
 
