@@ -111,7 +111,8 @@ Public Class PhysicalQuantityItem
                 Else
                     currentSysValue = Math.Round(obj.Value.Sum(Function(physicalData As PhysicalQuantityData) physicalData.Total), _kindProjData.SingleProjData.CalcDigit)
                 End If
-                If obj.Key.ParentId = 0 Then
+                ' A system whose parent was never added is listed at the top, as its row is.
+                If obj.Key.ParentId = 0 OrElse _kindProjData.GetSystemById(obj.Key.ParentId) Is Nothing Then
                     nodex.Nodes.Add(obj.Key.Id.ToString, obj.Key.Name & "|工程量:" & currentSysValue)
                 Else
                     If dicNodes.ContainsKey(obj.Key.ParentId) = False Then
