@@ -45,6 +45,7 @@ Public Class Module1Tests
 
         Dim folder As String = ProjectFolder("ProjConfig.xml", "ProjDB.tmp", "ProjDescription.rtf")
         Assert.Equal(0, CmdLine.Module1.Main({folder, packageFile}))
+        Assert.Equal(0, CmdLine.Module1.Main({folder}))
     End Sub
 
     <Fact>

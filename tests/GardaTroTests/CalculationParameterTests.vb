@@ -30,10 +30,17 @@ Public Class CalculationParameterTests
             row.SetAttribute("EndSize", "300")
             row.SetAttribute("Value", "40")
             file.SelectSingleNode("/计算参数/通用/管道保温厚度/给水").AppendChild(row)
-            Dim thickness As ConduitInsulateThicknessModelA = host.AddSingleProject("一号楼", file).CalcParamManager.ConduitInsulateThickness
+            ' A conduit diameter list emptied of its rows loads as an empty list.
+            Dim diameters As XmlNode = file.SelectSingleNode("/计算参数/通用/管道管径")
+            While diameters.HasChildNodes
+                diameters.RemoveChild(diameters.FirstChild)
+            End While
+            Dim parameters As CalculateParamData = host.AddSingleProject("一号楼", file).CalcParamManager
+            Dim thickness As ConduitInsulateThicknessModelA = parameters.ConduitInsulateThickness
 
             ' 180 lies between the shipped 50–150 and the added 200–300.
             Assert.Equal({0.0, 40.0}, {180, 250}.Select(Function(dn) thickness.GetThickness(AzSystemType.给水, dn)))
+            Assert.Equal(-1.0, parameters.ConduitDiameter.GetOutsideDiameter(50))
         End Using
     End Sub
 End Class

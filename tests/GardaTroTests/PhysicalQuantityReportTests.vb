@@ -113,6 +113,12 @@ Public Class PhysicalQuantityReportTests
                 Dim wrapped As Form = Acknowledging("查找", Sub() Press(report, "tsrBtnPhysicalTextSearchNext"))
                 Assert.NotNull(wrapped)
                 Assert.Equal("SC20", tree.FocusedNode.GetValue("Name"))
+                ' A star in the search also finds the multiplication sign.
+                text.Text = ""
+                text.Focus()
+                Type(form, "200*100")
+                Enter(form)
+                Assert.Equal("钢制槽式桥架 200×100", tree.FocusedNode.GetValue("Name"))
             End Sub)
     End Sub
 
@@ -133,7 +139,11 @@ Public Class PhysicalQuantityReportTests
             Dim kind As KindProjectData = host.AddElectrical(host.AddSingleProject("一号楼"))
             kind.AddSystem(New SimpleSystemData(3, 1, "WL1", 3))
             kind.AddQuantity("E5", 1, 3, host.Component(AzComponentType.配管, AzCptPropertyName.ComponentName, "SC32(明配)"), "6", 1)
+            ' A system whose parent was never added is a root row.
+            kind.AddSystem(New SimpleSystemData(4, 9, "WL2", 4))
+            kind.AddQuantity("E6", 1, 4, host.Component(AzComponentType.配管, AzCptPropertyName.ComponentName, "SC40(明配)"), "2", 1)
             kind.RefreshData(AzReportDataRefreshType.AllData)
+            Assert.Contains("[WL2]", Host.ReportRows(kind))
             Using list As New TreeView()
                 kind.PhysicalQuantityItem.LoadComponentNameList(list)
                 Dim pipe As TreeNode = list.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text.StartsWith("SC32(明配)"))

@@ -41,6 +41,14 @@ Public Class DbClassTests
         Assert.Equal("AL2", table.Rows(1)("Name"))
         Assert.Equal(600, CInt(table.Rows(1)("Width")))
         Assert.Equal(2.25, CDbl(table.Rows(1)("Reserve")))
+
+        ' A closed connection is opened again, and the statement is tried once more with its values.
+        db.Dispose()
+        db.SqlParameters.Add("AL3")
+        Using New ModalCloser()
+            Assert.True(db.ExecSQLPara("Insert Into Box(ID,Name) Values(3,?)", True, ""))
+        End Using
+        Assert.Equal("AL3", Rows(db, "Select Name From Box Where ID=?", 3).Rows(0)("Name"))
         db.Dispose()
     End Sub
 
