@@ -72,6 +72,19 @@ Public Class ElecSystemEditorTests
                                 Assert.Equal({"AL1"}, boxes.Nodes(0).Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
                                 Assert.Equal({"W1 照明", "W2 Pump"}, Circuits(editor))
                             End Sub)
+
+            ' A box that the database refuses fails the save, and its circuit is not written without it.
+            Dim db As New DbClass
+            db.DbLogin(dbFile, "any password")
+            Assert.True(db.ExecSQLPara("Create Trigger refuse Before Insert On Az_Elec_PowerBox Begin Select Raise(Abort, 'disk full'); End", True, ""))
+            db.Dispose()
+            Edit(dbFile, 3, Sub(editor, form)
+                                Click(Find(Of TreeView)(editor, "tvwPowerBoxList").Nodes(0))
+                                Press(editor, "tsrBtnAddPower")
+                                Find(Of SimpleButton)(editor, "btnCreateCircuit").PerformClick()
+                                Assert.NotNull(Acknowledging("数据操作", Sub() Assert.False(editor.Save())))
+                            End Sub)
+            Assert.Equal({"W1 1", "W2 1"}, Table(dbFile, "Select CircuitCode,Pid From Az_Elec_Circuit Order By ID"))
         End Using
     End Sub
 

@@ -304,6 +304,9 @@ Public Class ElecSystemEditor
                     Exit For
                 End If
             Next
+            ' A failed statement has rolled the transaction back, so no circuit is written
+            ' without its box.
+            If Not bolResult Then Return False
 
             ' Circuit rows are inserted with their own ID, unlike power boxes. ID is the last
             ' placeholder in both the insert and the update, so one parameter list built below
@@ -369,9 +372,10 @@ Public Class ElecSystemEditor
                     Exit For
                 End If
             Next
-            ' The transaction is committed after both loops. Any exception returns False.
-            Me.DataDB.CommitTransaction()
-            Return True
+            ' The transaction is committed after both loops, and only when no statement failed.
+            ' Any exception returns False.
+            If bolResult Then Me.DataDB.CommitTransaction()
+            Return bolResult
         Catch ex As Exception
             Return False
         End Try
