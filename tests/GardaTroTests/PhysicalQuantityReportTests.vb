@@ -148,6 +148,11 @@ Public Class PhysicalQuantityReportTests
                 kind.PhysicalQuantityItem.LoadComponentNameList(list)
                 Dim pipe As TreeNode = list.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text.StartsWith("SC32(明配)"))
                 Assert.Equal("SC32(明配)|工程量:6\照明|工程量:6\WL1|工程量:6", pipe.Nodes(0).Nodes(0).FullPath)
+                ' The system list names each system once, a sub-system listed after its own system too.
+                kind.AddSystem(New SimpleSystemData(5, 3, "WL1a", 5))
+                kind.PhysicalQuantityItem.LoadSystemList(list)
+                Assert.Equal({"照明", "动力", "WL2"}, list.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+                Assert.Equal("照明\WL1\WL1a", list.Nodes(0).Nodes.Cast(Of TreeNode)().Single().Nodes(0).FullPath)
             End Using
         End Using
     End Sub

@@ -50,25 +50,26 @@ Public Class PhysicalQuantityItem
         Dim x As Integer
         For Each sysData As SimpleSystemData In KindProjData.SystemItem
             If dicNodes.ContainsKey(sysData.Id) Then
-            ElseIf sysData.ParentId = 0 Then
+            ElseIf sysData.ParentId = 0 OrElse _kindProjData.GetSystemById(sysData.ParentId) Is Nothing Then
+                ' A system whose parent was never added is listed at the top, as its row is.
                 dicNodes.Add(sysData.Id, tvwList.Nodes.Add(sysData.Id.ToString, sysData.Name))
             Else
                 nodet = sysData
                 lisParent = New List(Of SimpleSystemData)
-                Do Until nodet.ParentId = 0
+                Do Until nodet.ParentId = 0 OrElse _kindProjData.GetSystemById(nodet.ParentId) Is Nothing
                     lisParent.Add(_kindProjData.GetSystemById(nodet.ParentId))
                     nodet = lisParent(lisParent.Count - 1)
                 Loop
                 ' The ancestor list runs from nearest parent to root, so it is read backwards.
                 For x = lisParent.Count - 1 To 0 Step -1
                     If dicNodes.ContainsKey(lisParent(x).Id) Then
-                    ElseIf lisParent(x).ParentId = 0 Then
+                    ElseIf lisParent(x).ParentId = 0 OrElse _kindProjData.GetSystemById(lisParent(x).ParentId) Is Nothing Then
                         dicNodes.Add(lisParent(x).Id, tvwList.Nodes.Add(lisParent(x).Id.ToString, lisParent(x).Name))
                     Else
                         dicNodes.Add(lisParent(x).Id, dicNodes(lisParent(x).ParentId).Nodes.Add(lisParent(x).Id.ToString, lisParent(x).Name))
                     End If
                 Next
-                dicNodes(sysData.ParentId).Nodes.Add(sysData.Id.ToString, sysData.Name)
+                dicNodes.Add(sysData.Id, dicNodes(sysData.ParentId).Nodes.Add(sysData.Id.ToString, sysData.Name))
             End If
         Next
         tvwList.EndUpdate()
