@@ -176,6 +176,13 @@ Public Class ParameterEditorTests
                 PressButton(editor, "btnAddParam")
                 Assert.Single(Rows(thickness, "SizeRange"))
                 Assert.Single(params.ConduitInsulateThickness.GetSystemData(GardaTro.AzEnum.AzSystemType.采暖回水).InsulateThicknessItem)
+                ' A system whose rows were all deleted starts again from the default range; 增加 focuses the row it adds.
+                PressButton(editor, "btnDeleteParam")
+                PressButton(editor, "btnAddParam")
+                Assert.Equal({"0＜D≤200"}, Rows(thickness, "SizeRange"))
+                Click(Titled(Find(Of TreeView)(editor, "tvwConduitInsulateThickness").Nodes, "给水"))
+                PressButton(editor, "btnAddParam")
+                Assert.Equal(2, DirectCast(thickness.MainView, GridView).FocusedRowHandle)
             End Sub)
     End Sub
 End Class

@@ -83,7 +83,7 @@ Partial Public Class ConduitInsulateThicknessModelA
             dataObj = New ConduitInsulateSystemA
             dataObj.SystemType = systemType
             _dataItems.Add(dataObj)
-        Else
+        ElseIf dataObj.InsulateThicknessItem.Count > 0 Then
             ' Example: a largest EndSize of 50 gives a new range 50–60. Lookup excludes StartSize,
             ' so 50 itself still belongs to the earlier range.
             Dim maxSize As Integer = dataObj.InsulateThicknessItem.Max(Function(dataObj2) dataObj2.EndSize)
@@ -95,7 +95,7 @@ Partial Public Class ConduitInsulateThicknessModelA
 
         dataObj.InsulateThicknessItem.Add(itemObj)
 
-        Return _dataItems.Count - 1
+        Return dataObj.InsulateThicknessItem.Count - 1
     End Function
 
     ''' <summary>
